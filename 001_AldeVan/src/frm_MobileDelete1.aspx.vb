@@ -1,0 +1,211 @@
+Imports System.Web.UI
+Imports System.Web.UI.MobileControls
+Imports System.Data
+Imports System.Data.OleDb
+Imports System.Web.UI.WebControls
+
+Partial Public Class frm_MobileDelete1
+    Inherits System.Web.UI.MobileControls.MobilePage
+#Region " Windows Form Designer generated code "
+
+    'This call is required by the Windows Form Designer.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+    End Sub
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
+        'CODEGEN: This method call is required by the Web Form Designer
+        'Do not modify it using the code editor.
+        InitializeComponent()
+    End Sub
+
+#End Region
+    ''' <summary>
+    ''' Runs on every request, postbacks included, so the search and list are rebuilt each time.
+    ''' Only exact matches on ExpID or description for the signed-in user are listed.
+    ''' </summary>
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' The numbers in these names do not follow display order; the order of Fields.Add below
+        ' decides it.
+        Dim oListVY1 As New ObjectListField()
+        Dim oListVY2 As New ObjectListField()
+        Dim oListVY3 As New ObjectListField()
+        Dim oListVY4 As New ObjectListField()
+        Dim oListVY5 As New ObjectListField()
+        Dim oListVY6 As New ObjectListField()
+        Dim oListVY7 As New ObjectListField()
+        Dim oListVY8 As New ObjectListField()
+        Dim oListVY9 As New ObjectListField()
+        Dim oListVY10 As New ObjectListField()
+        Dim oListVY11 As New ObjectListField()
+        Dim oListVY12 As New ObjectListField()
+        Dim oListVY13 As New ObjectListField()
+        Try
+            Dim text1 As String = Request("Exp_text")
+            If text1 = "" Then
+                Label1.Text = " Error!Please enter ExpenseID Or Expense Name."
+                Link1.Visible = True
+                Exit Sub
+            End If
+            Dim myText As String = ""
+            ' SQL Server needs CAST and + to build the summary text, while the other provider
+            ' joins with &. Both queries must return the same columns.
+            If Session.Item("gs_DataProvider") = "SQL" Then
+                myText = "SELECT (cast(ELDate as varchar) + ' ' + ProjectID + ' ' + ExpID + ' ' + Cast(ELChgAmt as varchar)) as MyText,ProjectID,ELID,ExpID,ELDescription,ELCost,ELMarkUp,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,ELPaid FROM ExpenseLog WHERE EmployeeID = ? AND " & _
+                          "(ExpID = ? OR ELDescription = ? )"
+            Else
+                myText = "SELECT (ELDate & ' ' & ProjectID & ' ' & ExpID & ' ' & ELChgAmt) as MyText,ProjectID,ELID,ExpID,ELDescription,ELCost,ELMarkUp,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,ELPaid FROM ExpenseLog WHERE EmployeeID = ? AND " & _
+                           "(ExpID = ? OR ELDescription = ? )"
+
+            End If
+            Dim gs_connectstring As String = Session.Item("gs_ConnectString")
+            Dim cn As New OleDbConnection(gs_connectstring)
+            Dim ds As New DataSet
+            cn.Open()
+            Dim myCmd As New OleDbCommand(myText, cn)
+            ' OLE DB binds ? markers by position and ignores these names, so the order must stay
+            ' employee, ExpID, description.
+            myCmd.Parameters.AddWithValue("@EmployeeID", Session.Item("UserID") & "")
+            myCmd.Parameters.AddWithValue("@ExpID", text1)
+            myCmd.Parameters.AddWithValue("@ELDescription", text1)
+            ' Only tests whether a first row exists; the value is that row's summary text.
+            Dim obj As String = CStr(myCmd.ExecuteScalar)
+            If obj = vbNullString Then
+                Label1.Text = " No Record Found."
+                Link1.Visible = True
+                myCmd = Nothing
+                Exit Sub
+            End If
+            ' The adapter reuses the command and its parameters, so the query runs a second time
+            ' to fill the table.
+            Dim adp As New OleDbDataAdapter(myCmd)
+            adp.Fill(ds, "ExpenseLog")
+            oListVY13.DataField = "MyText"
+            oListVY13.Title = "Summary"
+            oListVY2.DataField = "ProjectID"
+            oListVY2.Title = " Project ID "
+            oListVY4.DataField = "ExpID"
+            oListVY4.Title = " Expense ID "
+            oListVY5.DataField = "ELDescription"
+            oListVY5.Title = " Expense Name "
+            oListVY8.DataField = "ELCost"
+            oListVY8.Title = " Cost "
+            oListVY10.DataField = "ELDate"
+            oListVY10.Title = " Date "
+            oListVY1.DataField = "ELID"
+            oListVY1.Title = " ELID "
+            oListVY7.DataField = "ELUnits"
+            oListVY7.Title = " Units "
+            oListVY9.DataField = "ELChgAmt"
+            oListVY9.Title = " Charge Amount "
+            oListVY12.DataField = "ELBillable"
+            oListVY12.Title = " Billable "
+            ' The Edit handler reads this field's text back and treats only "Yes" as set, so this
+            ' format and that check must agree.
+            oListVY12.DataFormatString = "{0:'Yes';'Yes';No'}"
+            oListVY3.DataField = "ELMarkUp"
+            oListVY3.Title = " MarkUp "
+            oListVY11.DataField = "ELPosted"
+            oListVY11.Title = " Post "
+            oListVY11.DataFormatString = "{0:'Yes';'Yes';No'}"
+            oListVY6.DataField = "ELPaid"
+            oListVY6.Title = " Paid "
+            oListVY6.DataFormatString = "{0:'Yes';'Yes';No'}"
+            ' Only the added fields show, in the order added. Summary goes first because
+            ' ObjectList uses the first field as the item label when LabelField is not set.
+            OlstExpenseEntry.AutoGenerateFields = False
+            OlstExpenseEntry.DataSource = ds.Tables!ExpenseLog.DefaultView
+            OlstExpenseEntry.Fields.Add(oListVY13)
+            OlstExpenseEntry.Fields.Add(oListVY5)
+            OlstExpenseEntry.Fields.Add(oListVY4)
+            OlstExpenseEntry.Fields.Add(oListVY10)
+            OlstExpenseEntry.Fields.Add(oListVY2)
+            OlstExpenseEntry.Fields.Add(oListVY8)
+            OlstExpenseEntry.Fields.Add(oListVY7)
+            OlstExpenseEntry.Fields.Add(oListVY9)
+            OlstExpenseEntry.Fields.Add(oListVY3)
+            OlstExpenseEntry.Fields.Add(oListVY1)
+            ' The field is hidden but still bound, so ItemCommand can read ELID from the selected
+            ' item.
+            oListVY1.Visible = False
+            OlstExpenseEntry.Fields.Add(oListVY12)
+            OlstExpenseEntry.Fields.Add(oListVY11)
+            OlstExpenseEntry.Fields.Add(oListVY6)
+            OlstExpenseEntry.DataBind()
+        Catch ex As Exception
+            Label1.Text = ex.Message
+            Link1.Visible = True
+        End Try
+    End Sub
+
+    Private Sub Form1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Activate
+    End Sub
+
+    Private Sub frm_del_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles frm_del.Activate
+        Label2.Text = "Expense Entry Deleted successfully"
+    End Sub
+
+    ''' <summary>
+    ''' Command names must be exactly "Delete" or "Edit"; any other command does nothing.
+    ''' </summary>
+    Private Sub OlstExpenseEntry_ItemCommand(ByVal sender As Object, ByVal e As System.Web.UI.MobileControls.ObjectListCommandEventArgs) Handles OlstExpenseEntry.ItemCommand
+        Dim ocommand As String = e.CommandName
+        Select Case ocommand
+            Case "Delete"
+                Session.Item("ELID") = e.ListItem("ELID")
+                Dim sql As String = "DELETE FROM ExpenseLog WHERE ELID = ? "
+                Try
+                    ' ELID must be GUID text. Anything else throws here, before the connection
+                    ' opens, and the catch below writes the error.
+                    Dim elid As New Guid(CStr(Session.Item("ELID")))
+                    Dim gs_ConnectString As String = CStr(Session.Item("gs_ConnectString"))
+                    Dim cnERPSuite As New OleDbConnection(gs_ConnectString)
+                    cnERPSuite.Open()
+                    Dim objCMD As New OleDbCommand(sql, cnERPSuite)
+                    objCMD.Parameters.AddWithValue("@ELID", elid)
+                    objCMD.ExecuteNonQuery()
+                    ' Switches to the confirmation form only after the delete ran without an
+                    ' exception.
+                    ActiveForm = Me.frm_del
+                Catch ex As Exception
+                    Response.Write("Error!")
+                End Try
+
+            Case "Edit"
+                Session.Item("ELID") = e.ListItem("ELID")
+                Session.Item("ProjectID") = e.ListItem("ProjectID")
+                Session.Item("ExpID") = e.ListItem("ExpID")
+                Session.Item("ELDescription") = e.ListItem("ELDescription")
+                Session.Item("ELDate") = e.ListItem("ELDate")
+                Session.Item("ELCost") = e.ListItem("ELCost")
+                Session.Item("ELUnits") = e.ListItem("ELUnits")
+                Session.Item("ELID") = e.ListItem("ELID")
+                Session.Item("ELMarkUp") = e.ListItem("ELMarkUp")
+                Session.Item("ELChgAmt") = e.ListItem("ELChgAmt")
+                ' Flags arrive as display text; -1 and 0 match VB's numeric True and False for the
+                ' edit page.
+                If e.ListItem("ELBillable") = "Yes" Then
+                    Session.Item("ELBillable") = -1
+                Else
+                    Session.Item("ELBillable") = 0
+                End If
+
+                If e.ListItem("ELPosted") = "Yes" Then
+                    Session.Item("ELPosted") = -1
+                Else
+                    Session.Item("ELPosted") = 0
+                End If
+
+
+                If e.ListItem("ELPaid") = "Yes" Then
+                    Session.Item("ELPaid") = -1
+                Else
+                    Session.Item("ELPaid") = 0
+                End If
+                Me.RedirectToMobilePage("frm_MobileEdit.aspx")
+        End Select
+    End Sub
+End Class
