@@ -1,0 +1,13 @@
+#!/usr/bin/env bash
+# Builds both parts (and the test projects); with "test", also runs every test under Mono on a virtual display.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build AldeVanLanriRix.slnx -nologo -v q
+[ "${1:-}" = test ] || exit 0
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+status=0
+for t in tests/*/bin/Debug/net48/*.Tests.dll; do
+  xvfb-run -a mono "$runner" "$t" -parallel none || status=1
+done
+exit $status
