@@ -5,9 +5,9 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build AldeVanLanriRix.slnx -nologo -v q
 [ "${1:-}" = test ] || exit 0
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 status=0
 for t in tests/*/bin/Debug/net48/*.Tests.dll; do
+  runner=$(dirname "$t")/xunit.console.exe   # each test project copies the runner beside its tests
   xvfb-run -a mono "$runner" "$t" -parallel none || status=1
 done
 exit $status

@@ -13,15 +13,6 @@ Public Module TimeLockRegLic
     Public gvi_NumOfPaidUsers As Short
     Public gs_Lickey As String
 
-    ''' <summary>
-    ''' Ansi marshals strings as single-byte text, and ByRef lets the library write back into the
-    ''' caller's string. Callers here treat a return of 0 as success.
-    ''' </summary>
-    Public Declare Ansi Function CheckTimeLock Lib "BQTimeLock90.dll" (ByRef strCoName As String, ByRef strAppCode As String, ByRef strAppendChars As String, ByRef strAppName As String) As Integer
-    Public Declare Ansi Function gf_WriteRegKey Lib "BQTimeLock90.dll" (ByRef strRegKey As String, ByRef strAppCode As String, ByRef strAppendChars As String) As Integer
-    Public Declare Ansi Function IsRegKeyOK Lib "BQTimeLock90.dll" (ByRef strRegKey As String, ByRef strCoName As String, ByRef strAppCode As String, ByRef strAppendChars As String) As Integer
-    Public Declare Ansi Function IsLicKeyOk Lib "BQTimeLock90.dll" (ByRef strLicKey As String, ByRef strNUsers As String, ByRef strCoName As String, ByRef strAppCode As String, ByRef strAppendChars As String) As Integer
-
     Public Function gf_CheckTimeLock(ByVal pls_CoName As String, ByVal pls_ProdCode As String, ByVal pls_ProdName As String, ByVal pls_ProdAppendChar As String) As Integer
         Dim li_Result As Integer
         Try

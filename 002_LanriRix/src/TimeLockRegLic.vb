@@ -9,10 +9,6 @@ Module TimeLockRegLic
     Public gvi_NumOfPaidUsers As Short
     Public gs_Lickey As String
 
-	Declare Function gf_WriteRegKey Lib "BQTimeLock90.dll" (ByRef strRegKey As String, ByRef strProdCode As String, ByRef strAppendChars As String) As Integer
-	Declare Function IsRegKeyOK Lib "BQTimeLock90.dll" (ByRef strRegKey As String, ByRef strCoName As String, ByRef strProdCode As String, ByRef strAppendChars As String) As Integer
-	Declare Function IsLicKeyOk Lib "BQTimeLock90.dll" (ByRef strLicKey As String, ByRef strNUsers As String, ByRef strCoName As String, ByRef strProdCode As String, ByRef strAppendChars As String) As Integer
-
     ''' <summary>
     ''' Returns whatever CheckTimeLock returns. If it throws, the function returns 0, the Integer
     ''' default, not the -1 held in li_TimeLockReturnValue.

@@ -443,7 +443,7 @@ Partial Class frmWebiServer
         Me.CmdMovetoWU.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CmdMovetoWU.Location = New System.Drawing.Point(231, 45)
         Me.CmdMovetoWU.Name = "CmdMovetoWU"
-        Me.CmdMovetoWU.Size = New System.Drawing.Size(60, 22)
+        Me.CmdMovetoWU.Size = New System.Drawing.Size(60, 26)
         Me.CmdMovetoWU.TabIndex = 20
         Me.CmdMovetoWU.Text = ">"
         '
@@ -453,7 +453,7 @@ Partial Class frmWebiServer
         Me.cmdMoveAllToWU.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdMoveAllToWU.Location = New System.Drawing.Point(231, 73)
         Me.cmdMoveAllToWU.Name = "cmdMoveAllToWU"
-        Me.cmdMoveAllToWU.Size = New System.Drawing.Size(60, 22)
+        Me.cmdMoveAllToWU.Size = New System.Drawing.Size(60, 26)
         Me.cmdMoveAllToWU.TabIndex = 21
         Me.cmdMoveAllToWU.Text = "> >"
         '
@@ -463,7 +463,7 @@ Partial Class frmWebiServer
         Me.cmdMoveAllToE.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdMoveAllToE.Location = New System.Drawing.Point(231, 146)
         Me.cmdMoveAllToE.Name = "cmdMoveAllToE"
-        Me.cmdMoveAllToE.Size = New System.Drawing.Size(60, 22)
+        Me.cmdMoveAllToE.Size = New System.Drawing.Size(60, 26)
         Me.cmdMoveAllToE.TabIndex = 24
         Me.cmdMoveAllToE.Text = "< <"
         '
@@ -473,7 +473,7 @@ Partial Class frmWebiServer
         Me.cmdMoveToE.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdMoveToE.Location = New System.Drawing.Point(231, 119)
         Me.cmdMoveToE.Name = "cmdMoveToE"
-        Me.cmdMoveToE.Size = New System.Drawing.Size(60, 22)
+        Me.cmdMoveToE.Size = New System.Drawing.Size(60, 26)
         Me.cmdMoveToE.TabIndex = 23
         Me.cmdMoveToE.Text = "<"
         '
@@ -543,7 +543,6 @@ Partial Class frmWebiServer
         Me.lblRegister.TabIndex = 15
         Me.lblRegister.TabStop = True
         Me.lblRegister.Text = "This product is not registered. Click here to Register "
-        Me.lblRegister.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'lblNumOfUsers
         '

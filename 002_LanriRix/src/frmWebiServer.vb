@@ -83,6 +83,7 @@ Public Class frmWebiServer
     End Sub
     Private Sub frmWebiServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
+            Me.StartPosition = FormStartPosition.Manual
             Me.Top = gf_GetfromReg("Software\BRINOMEX\BM08\" & Me.Name, "Top", "10")
             Me.Left = gf_GetfromReg("Software\BRINOMEX\BM08\" & Me.Name, "Left", "10")
             'Determine Application name and path
@@ -316,6 +317,36 @@ SUCCESS:
         lcn_connection = Nothing
         Return True
 
+    End Function
+    Private Function fp_checkValidDB() As Boolean
+        Try
+            gf_Connection(False)
+            If chkSQLServer.Checked Then
+                fs_ServerName = txtServerName.Text.Trim()
+                fs_InitialCatalog = MyTrim(cmbDatabaseNames.Text)
+                If chkUseWinAuth.Checked Then
+                    gs_ConnectString = "Provider=SQLOLEDB;Data Source=" & fs_ServerName & ";Initial Catalog=" & fs_InitialCatalog & ";Integrated Security = SSPI;"
+                Else
+                    gs_ConnectString = "Provider=SQLOLEDB;Data Source=" & fs_ServerName & ";Initial Catalog=" & fs_InitialCatalog & ";User ID=" & txtSaID.Text.Trim() & ";Password=" & txtSaPwd.Text.Trim() & ";"
+                End If
+            Else
+                fs_TempDBDir = Trim(txtDb_Path.Text)
+                fs_DBPwd = ff_GetPwd(fs_TempDBDir)
+                gs_ConnectString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & fs_TempDBDir & ";Jet OLEDB:Database Password=" & fs_DBPwd
+            End If
+            fs_connectstring = gs_ConnectString
+            gf_Connection(True)
+            If gc_Connection.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, "BQSTable", Nothing}).Rows.Count = 0 Then
+                gf_Connection(False)
+                MessageBox.Show("The selected database is not a valid database.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Return False
+            End If
+            Return True
+        Catch ex As Exception
+            gf_Connection(False)
+            MessageBox.Show("An error occured while opening the database." & vbCrLf & vbCrLf & "Error:" & ex.Message(), "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
+        End Try
     End Function
 
     Public Function ff_GetPwd(ByRef filename As String, Optional ByVal SaveNewPasswd As String = "") As String
@@ -1278,19 +1309,19 @@ SUCCESS:
     End Sub
 
     Private Sub pctNxt_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctNxt.MouseMove
-        pctNxt.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "\next1glow.gif")
+        pctNxt.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/next1glow.gif")
     End Sub
 
     Private Sub pctNxt_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctNxt.MouseLeave
-        pctNxt.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "\next1.gif")
+        pctNxt.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/next1.gif")
     End Sub
 
     Private Sub pctPrev_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctPrev.MouseMove
-        pctPrev.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "\Previous1glow.gif")
+        pctPrev.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/Previous1glow.gif")
     End Sub
 
     Private Sub pctPrev_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctPrev.MouseLeave
-        pctPrev.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "\Previous1.gif")
+        pctPrev.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/Previous1.gif")
     End Sub
 
     Private Sub chkUseWinAuth_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseWinAuth.CheckedChanged

@@ -10,7 +10,7 @@ Module mdlGProc
     Public Const msgQYN As Int32 = vbQuestion + vbYesNo
     Public Const msgCOK As Int32 = vbCritical + vbOKOnly
     Public Const msgCYN As Int32 = vbCritical + vbYesNo
-    Public APP_PATH As String = System.Windows.Forms.Application.ExecutablePath.Substring(0, System.Windows.Forms.Application.ExecutablePath.LastIndexOf("\"))
+    Public APP_PATH As String = System.Windows.Forms.Application.ExecutablePath.Substring(0, System.Windows.Forms.Application.ExecutablePath.LastIndexOfAny("\/"))
     Public gc_Connection As New OleDb.OleDbConnection
     Public gb_InEvalMode As Boolean
     Public gs_ExpDate, gs_RegKey, gs_CoName As String
@@ -27,10 +27,6 @@ Module mdlGProc
     ' WinApi HelpFile Function
     Public Declare Function BQHelp Lib "user32" Alias "WinHelpA" (ByVal hwnd As Int32, ByVal lpHelpFile As String, ByVal wCommand As Int32, ByVal dwData As Int32) As Int32
 
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Int32, ByVal lpFileName As String) As Int32
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As Int32, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Int32, ByVal lpFileName As String) As Int32
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Int32
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As Int32, ByVal lpString As Int32, ByVal lpFileName As String) As Int32
     Public Declare Function lstrcat Lib "kernel32" Alias "lstrcatA" (ByVal lpString1 As String, ByVal lpString2 As String) As Int32
 
     Public Function MyTrim(ByVal inString As String) As String
