@@ -57,18 +57,18 @@ Partial Public Class frm_MobileInsertSucc
         ' This is the total base cost, cost times units, not a per-unit figure.
         dblUnitCost = CDbl(dblCost * intELUnit)
         dblMU = CDbl(Session("Mu"))
-        If Session("tax1") <> "" Or Session("tax1") <> 0 Then
+        If Session("tax1") <> "" AndAlso Session("tax1") <> 0 Then
             ' Converts a percentage to a fraction, so 8 becomes 0.08.
             dblTax1 = CDbl(Session("Tax1") / 100)
         Else
             dblTax1 = 0
         End If
-        If Session("tax2") <> "" Or Session("tax2") <> 0 Then
+        If Session("tax2") <> "" AndAlso Session("tax2") <> 0 Then
             dblTax2 = CDbl(Session("Tax2") / 100)
         Else
             dblTax2 = 0
         End If
-        If Session("tax3") <> "" Or Session("tax3") <> 0 Then
+        If Session("tax3") <> "" AndAlso Session("tax3") <> 0 Then
             dblTax3 = CDbl(Session("tax3") / 100)
         Else
             dblTax3 = 0
@@ -131,7 +131,7 @@ Partial Public Class frm_MobileInsertSucc
             objCommand.Parameters.AddWithValue("@ELID", strID)
             objCommand.Parameters.AddWithValue("@EmployeeID", CStr(Session("UserID")) & "")
             objCommand.Parameters.AddWithValue("@ProjectID", strProjectID & "")
-            objCommand.Parameters.AddWithValue("@ExpID", strExpenseID & " ")
+            objCommand.Parameters.AddWithValue("@ExpID", strExpenseID & "")
             objCommand.Parameters.AddWithValue("@ELDescription", strELDescription & "")
             objCommand.Parameters.AddWithValue("@ELDate", strELDate & "")
             objCommand.ExecuteNonQuery()

@@ -28,7 +28,7 @@ Public Class MobileEditCard1_2
     End Sub
 
     Private Sub Form1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Activate
-
+        Session("sDate") = Session("Sel_date")
     End Sub
 
     Private Sub Command1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command1.Click

@@ -65,23 +65,23 @@ Public Class MobileEditCard7
                 num1 = Session("TEBill")
             End If
 
-            ' Overtime, extra work and posted flags default to 0 when unset.
+            ' Overtime, extra work and posted flags keep the entry's own values when unset.
             If Session("OT") <> "" Then
                 num2 = Session("OT")
             Else
-                num2 = 0
+                num2 = Session("TEOT")
             End If
 
             If Session("XT") <> "" Then
                 num3 = Session("XT")
             Else
-                num3 = 0
+                num3 = Session("TEXT")
             End If
 
             If Session("App") <> "" Then
                 Flag2 = Session("App")
             Else
-                Flag2 = 0
+                Flag2 = Session("TEPost")
             End If
 
             Dim EmployeeID As String
@@ -196,11 +196,11 @@ Public Class MobileEditCard7
                 Do While myReaderf.Read()
                     ' A blank column leaves that rate as it was, so one fee rate can be set while
                     ' the other stays 0.
-                    If myReaderf("FSBillRate") <> "" Then 'preset according to the following criteria
+                    If myReaderf("FSBillRate") & "" <> "" Then 'preset according to the following criteria
                         ActBRa = myReaderf("FSBillRate")
                     End If
 
-                    If myReaderf("FSCostRate") <> "" Then 'preset according to the following criteria
+                    If myReaderf("FSCostRate") & "" <> "" Then 'preset according to the following criteria
                         ActCRa = myReaderf("FSCostRate")
                     End If
                     ' Only the first row returned is used; with no ORDER BY the provider decides
@@ -286,8 +286,8 @@ Public Class MobileEditCard7
             ' Catch exception here
             Label1.Text = "Error! " & myException.Message
         Finally
-            ' Runs after success or failure: the entry fields are cleared so a retry needs them
-            ' set again, while Billable, OT, XT, App and TEID are kept.
+            ' Runs after success or failure: the entry fields and the picks and flags are cleared
+            ' so a retry needs them set again, while TEID is kept.
             myConnection.Close()
 
             Session("Sel_date") = ""
@@ -296,6 +296,12 @@ Public Class MobileEditCard7
             Session("ahrs") = ""
             Session("bhrs") = ""
             Session("TEDescription") = ""
+            Session("Prj_val") = ""
+            Session("Act_val") = ""
+            Session("Billable") = ""
+            Session("OT") = ""
+            Session("XT") = ""
+            Session("App") = ""
 
         End Try
 

@@ -226,7 +226,7 @@ done:
                 ' column receives aHours.
                 Cmd2.Parameters.AddWithValue("?", EmployeeID & "")
                 Cmd2.Parameters.AddWithValue("?", ProjectID & "")
-                Cmd2.Parameters.AddWithValue("?", ActivityID & " ")
+                Cmd2.Parameters.AddWithValue("?", ActivityID & "")
                 Cmd2.Parameters.AddWithValue("?", TEDescription & "")
                 Cmd2.Parameters.AddWithValue("?", TEDate & "")
                 Cmd2.Parameters.AddWithValue("?", ProjectName & "")
@@ -243,7 +243,7 @@ done:
                 Dim Cmd2 As New OleDbCommand(tempSQlString, Conn)
                 Cmd2.Parameters.AddWithValue("?", EmployeeID & "")
                 Cmd2.Parameters.AddWithValue("?", ProjectID & "")
-                Cmd2.Parameters.AddWithValue("?", ActivityID & " ")
+                Cmd2.Parameters.AddWithValue("?", ActivityID & "")
                 Cmd2.Parameters.AddWithValue("?", TEDescription & "")
                 Cmd2.Parameters.AddWithValue("?", TEDate & "")
                 Cmd2.Parameters.AddWithValue("?", ProjectName & "")

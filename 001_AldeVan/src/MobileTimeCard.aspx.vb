@@ -42,7 +42,7 @@ Public Class MobileTimeCard
         Label3.Text = Session.Item("EvalMsg2")
         Label4.Text = Session.Item("EvalMsg3")
 
-        Session.Item("UserID") = UCase(Session.Item("gs_UserID"))
+        Session.Item("UserID") = UCase(Session.Item("gs_UserID") & "")
         If Session.Item("UserID") = "" Then
             RedirectToMobilePage("Default.aspx")
             Exit Sub

@@ -32,28 +32,28 @@ Public Class frm_MobileUpdate
         Dim strProjectID As String = Me.Session("ProjectID")
         Dim strExpID As String = Me.Session("ExpID")
         Dim strELDes As String = Me.Session("ELDescription")
-        Dim strELUnits As Integer = Me.Session("ELUnits")
+        Dim strELUnits As Double = Me.Session("ELUnits")
         Dim dblELCost As Double = Me.Session("ELCost")
         Dim AmountOriginal As Double = dblELCost * strELUnits
 
-        Dim dblELMu As Double = Me.Session("ELMu")
+        Dim dblELMu As Double = Me.Session("ELMarkUp")
 
         Dim dblTax1 As Double
         Dim dblTax2 As Double
         Dim dblTax3 As Double
-        If Me.Session("tax1") <> "" Or Me.Session("tax1") <> 0 Then
+        If Me.Session("tax1") <> "" AndAlso Me.Session("tax1") <> 0 Then
             dblTax1 = Me.Session("Tax1") / 100
         Else
             dblTax1 = 0
         End If
 
-        If Me.Session("tax2") <> "" Or Me.Session("tax2") <> 0 Then
+        If Me.Session("tax2") <> "" AndAlso Me.Session("tax2") <> 0 Then
             dblTax2 = Me.Session("Tax2") / 100
         Else
             dblTax2 = 0
         End If
 
-        If Me.Session("tax3") <> "" Or Me.Session("tax3") <> 0 Then
+        If Me.Session("tax3") <> "" AndAlso Me.Session("tax3") <> 0 Then
             dblTax3 = Me.Session("tax3") / 100
         Else
             dblTax3 = 0
@@ -67,15 +67,15 @@ Public Class frm_MobileUpdate
         End If
 
         Dim strsReimbursable As Integer
-        If Not Me.Session("Reimbursable") Is Nothing Then
+        If Me.Session("Reimbursable") <> "" Then
             strsReimbursable = Me.Session("Reimbursable")
         Else
             strsReimbursable = 0
         End If
 
         Dim strELPosted As Integer
-        If Not Me.Session("Approved") Is Nothing Then
-            strELPosted = Me.Session("Approved")
+        If Not Me.Session("ELPosted") Is Nothing Then
+            strELPosted = Me.Session("ELPosted")
         Else
             strELPosted = 0
         End If

@@ -35,7 +35,7 @@ Public Class MobileEditCard4
         Session("sActivityID") = Session("ActivityID")
         '***Test to make sure entry in fld_HoursUsed is A Number***
         Dim c As Boolean = False
-        Dim i As Object = Trim(Request("bhrs_Txt"))
+        Dim i As Object = Strings.Trim(Request("bhrs_Txt"))
         Dim p As Integer = Len(i)
         Dim v(p) As String
         ' IsNumeric accepts thousands separators such as "1,000", so any comma is rejected here;
@@ -62,7 +62,7 @@ Public Class MobileEditCard4
                 ahrs_txt.Visible = False
                 Command1.Visible = False
             Else
-                Session("bhrs") = Trim(Request("bhrs_Txt"))
+                Session("bhrs") = Strings.Trim(Request("bhrs_Txt"))
             End If
         End If
     End Sub

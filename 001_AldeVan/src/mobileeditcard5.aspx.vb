@@ -54,7 +54,7 @@ Public Class MobileEditCard5
         '***Test to make sure entry in fld_HoursUsed is A Number***
         Dim c As Boolean = False
             ' The checks read the posted text, not the fallback from shrs.
-            Dim i As Object = Trim(Request("ahrs_txt"))
+            Dim i As Object = Strings.Trim(Request("ahrs_txt"))
             Dim p As Integer = Len(i)
             Dim v(p) As String
             If p > 1 Then
@@ -67,8 +67,8 @@ Public Class MobileEditCard5
             Next j
             End If
 
-        ' Reached only when both the posted hours and shrs are empty.
-        If Session("ahrs") = "" Then
+        ' Checks posted hours, and an empty value when nothing was posted and shrs is empty.
+        If Request("ahrs_txt") <> "" Or Session("ahrs") = "" Then
             If Not (IsNumeric(i)) Then
                 lbl_msg.Text = "Error! Enter a Valid Number."
                 ' Hides the entry controls so the error and Link1 stand out.
@@ -84,7 +84,7 @@ Public Class MobileEditCard5
                 TeDes_txt.Visible = False
                 Command1.Visible = False
             Else
-                Session("ahrs") = Trim(Request("ahrs"))
+                Session("ahrs") = Strings.Trim(Request("ahrs_txt"))
             End If
         End If
     End Sub
