@@ -1,5 +1,5 @@
 <%@ Page AutoEventWireup="false" Inherits="AldeVan.MobileDeleteCard0_1" %>
-<mobile:Form id="Form2" runat="server" Action="MobileDeletecard.aspx">
+<mobile:Form id="Form2" runat="server" Action="MobileDeletecard.aspx" Method="Get">
 	<mobile:Label id="Label1" runat="server" Text="Edit or delete a time entry" />
 	<mobile:Label id="Label6" runat="server" Text="The entries of the date you type are listed." />
 	<mobile:Label id="Label2" runat="server" Text="Date (m/d/yyyy):" />

@@ -130,12 +130,13 @@ Namespace System.Web.UI.MobileControls
         End Function
     End Class
 
-    ''' <summary>One card of a MobilePage; Action posts its fields (named by ID) to another page instead.</summary>
+    ''' <summary>One card of a MobilePage; Action posts its fields (named by ID) to another page instead (in its query string with Method="Get").</summary>
     Public Class Form
         Inherits Control
         Public Event Activate As EventHandler
         Public Property Title As String = ""
         Public Property Action As String = ""
+        Public Property Method As String = "Post"
 
         Friend Sub RaiseActivate()
             RaiseEvent Activate(Me, EventArgs.Empty)
@@ -143,7 +144,7 @@ Namespace System.Web.UI.MobileControls
 
         Protected Overrides Sub Render(w As HtmlTextWriter)
             Dim p = DirectCast(Page, MobilePage)
-            w.Write("<form method=""post"" action=""" & MobilePage.Enc(If(Action = "", p.SelfUrl(Nothing), p.Url(Action))) & """>")
+            w.Write("<form method=""" & Method.ToLower() & """ action=""" & MobilePage.Enc(If(Action = "", p.SelfUrl(Nothing), p.Url(Action))) & """>")
             If Action = "" Then w.Write("<input type=""hidden"" name=""__MP"" value=""" & MobilePage.Enc(p.Key) & """/><input type=""hidden"" name=""__MF"" value=""" & MobilePage.Enc(ID) & """/>")
             RenderChildren(w)
             w.Write("</form>")

@@ -70,10 +70,10 @@ Namespace Global.System.Data.OleDb
             For k As Integer = 0 To t.Count - 1
                 Dim p As Integer = Near(t, k, -1), q As Integer = Near(t, k, 1)
                 If t(k) = "&" Then
-                    ' Jet's & takes Null as "".
+                    ' Jet's & takes Null as "" and a whole number without ".0".
                     t(k) = "||"
-                    If p >= 0 AndAlso IsName(t(p)) Then t(p) = "ifnull(" & t(p) & ",'')"
-                    If q >= 0 AndAlso IsName(t(q)) Then t(q) = "ifnull(" & t(q) & ",'')"
+                    If p >= 0 AndAlso IsName(t(p)) Then t(p) = JetText(t(p))
+                    If q >= 0 AndAlso IsName(t(q)) Then t(q) = JetText(t(q))
                 ElseIf t(k) = "+" AndAlso ((p >= 0 AndAlso t(p).StartsWith("'")) OrElse (q >= 0 AndAlso t(q).StartsWith("'"))) Then
                     t(k) = "||"
                 ElseIf String.Equals(t(k), "TOP", StringComparison.OrdinalIgnoreCase) AndAlso p >= 0 AndAlso q >= 0 AndAlso
@@ -98,7 +98,11 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Private Shared Function IsName(ByVal s As String) As Boolean
-            Return (Char.IsLetter(s(0)) OrElse s(0) = "_"c OrElse s(0) = "["c) AndAlso Not s.StartsWith("ifnull(")
+            Return (Char.IsLetter(s(0)) OrElse s(0) = "_"c OrElse s(0) = "["c) AndAlso Not s.StartsWith("(CASE")
+        End Function
+
+        Private Shared Function JetText(ByVal name As String) As String
+            Return "(CASE WHEN typeof(" & name & ")='real' THEN printf('%.15g'," & name & ") ELSE ifnull(" & name & ",'') END)"
         End Function
     End Class
 End Namespace
