@@ -5,6 +5,9 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build AldeVanLanriRix.slnx -nologo -v q
 [ "${1:-}" = test ] || exit 0
+# The tests' temporary files and the Manager's registry go to a folder of their own, removed afterwards.
+tmp=$(mktemp -d); trap 'rm -rf "$tmp"' EXIT
+export TMPDIR=$tmp MONO_REGISTRY_PATH=$tmp/registry
 status=0
 for t in tests/*/bin/Debug/net48/*.Tests.dll; do
   runner=$(dirname "$t")/xunit.console.exe   # each test project copies the runner beside its tests

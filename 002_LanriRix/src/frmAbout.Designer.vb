@@ -56,7 +56,7 @@ Partial Class frmAbout
 		Me.lblVersion.ForeColor = System.Drawing.SystemColors.ControlText
 		Me.lblVersion.Location = New System.Drawing.Point(227, 9)
 		Me.lblVersion.Name = "lblVersion"
-		Me.lblVersion.Size = New System.Drawing.Size(161, 14)
+		Me.lblVersion.Size = New System.Drawing.Size(161, 16)
 		Me.lblVersion.TabIndex = 8
 		Me.lblVersion.Text = "Version 9.0.1.0"
 		Me.lblVersion.TextAlign = System.Drawing.ContentAlignment.MiddleRight

@@ -458,6 +458,7 @@ SUCCESS:
             If li_RetVal = 1 Then
                 MsgBox("BillQuick Mobile Time Lock verification failed.", MsgBoxStyle.Critical, _
                      "cmdVerify_Click()")
+                fi_NeedsToUpdateWebSettings = False
                 System.Windows.Forms.Application.Exit() 'leave function
                 Exit Sub
             End If
@@ -813,6 +814,7 @@ SUCCESS:
         For ii = 0 To lstEmployees.SelectedItems.Count - 1
             lstWebUsers.Items.Add(lstEmployees.SelectedItems.Item(ii))
         Next
+        lstEmployees.ClearSelected()
         For i = 0 To lstWebUsers.Items.Count - 1
             pos = lstEmployees.FindStringExact(lstWebUsers.GetItemText(lstWebUsers.Items.Item(i)))
             If pos >= 0 Then lstEmployees.Items.RemoveAt(pos)
@@ -838,6 +840,7 @@ SUCCESS:
         For i = 0 To lstWebUsers.SelectedItems.Count - 1
             lstEmployees.Items.Add(lstWebUsers.SelectedItems.Item(i))
         Next
+        lstWebUsers.ClearSelected()
         For ii = 0 To lstEmployees.Items.Count - 1
             pos = lstWebUsers.FindStringExact(lstEmployees.GetItemText(lstEmployees.Items.Item(ii)))
             If pos >= 0 Then lstWebUsers.Items.RemoveAt(pos)

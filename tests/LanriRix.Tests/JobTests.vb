@@ -51,6 +51,7 @@ Public Class JobTests
         Dim seen = Run(Sub()
                            Dim fm = OpenMain()
                            Ctl(fm, "txtDb_Path").Text = db
+                           CType(Ctl(fm, "txtTimeIncr"), NumericUpDown).Value = 0.5D
                            Click(fm, "cmdVerify_Click")
                            coName = Ctl(fm, "lblCoName").Text
                            Pump()
@@ -121,25 +122,25 @@ Public Class JobTests
 
     <Fact>
     Public Sub M6_AssignMobileUsersEachWayCappedAndSaved()
-        Dim db As String = NewDb("INSERT INTO WebUsers (EmployeeID, Misc1) VALUES ('E4', 'BM08E');")
+        Dim db As String = NewDb()
         Dim lists As New List(Of String)
         Dim seen = Run(Sub()
                            Dim fm = OpenMain()
-                           BehindCheck(db, 2)
+                           BehindCheck(db, 3)
                            Mem(fm, "fp_CheckWebUserTable")
                            Dim emp As ListBox = Ctl(fm, "lstEmployees"), web As ListBox = Ctl(fm, "lstWebUsers")
                            Dim show = Sub() lists.Add(String.Join(",", emp.Items.Cast(Of String)) & "|" & String.Join(",", web.Items.Cast(Of String)))
-                           show()
-                           emp.SelectedItem = "E1" : Click(fm, "CmdMovetoWU_Click") : show()
-                           web.ClearSelected() : web.SelectedItem = "E4" : Click(fm, "cmdMoveToE_Click") : show()
+                           emp.SetSelected(0, True) : emp.SetSelected(1, True) : Click(fm, "CmdMovetoWU_Click") : show()
+                           Click(fm, "CmdMovetoWU_Click") : show()
+                           web.SelectedItem = "E1" : Click(fm, "cmdMoveToE_Click") : show()
                            Click(fm, "cmdMoveAllToE_Click") : show()
                            Click(fm, "cmdMoveAllToWU_Click") : show()
                            Mem(fm, "fp_UpdateUsers")
                        End Sub)
-        Assert.Equal({"E1,E2,E3|E4", "E2,E3|E1,E4", "E2,E3,E4|E1", "E1,E2,E3,E4|", "E3,E4|E1,E2"}, lists)
+        Assert.Equal({"E3,E4|E1,E2", "E3,E4|E1,E2", "E1,E3,E4|E2", "E1,E2,E3,E4|", "E4|E1,E2,E3"}, lists)
         Assert.Single(seen)
-        Assert.Contains("maximum license limit of : 2.", seen(0))
-        Assert.Equal({"E1", "E2"}, Sql(db, "SELECT EmployeeID FROM WebUsers WHERE Misc1 = 'BM08E' ORDER BY EmployeeID"))
+        Assert.Contains("maximum license limit of : 3.", seen(0))
+        Assert.Equal({"E1", "E2", "E3"}, Sql(db, "SELECT EmployeeID FROM WebUsers WHERE Misc1 = 'BM08E' ORDER BY EmployeeID"))
     End Sub
 
     ' A web folder holding a Web.Config with what comes before <appSettings> and an old <appSettings>.
@@ -270,12 +271,15 @@ Public Class JobTests
 
     <Fact>
     Public Sub M10_AboutShowsVersionHelpRunsExitCloses()
-        Dim version As String = "", closeShown As Boolean, aboutGone As Boolean, mainGone As Boolean
+        Dim version As String = "", drawn As Boolean, closeShown As Boolean, aboutGone As Boolean, mainGone As Boolean
         Dim seen = Run(Sub()
                            Dim fm = OpenMain()
                            Click(fm, "cmdAbout_Click")
                            Dim about As frmAbout = Application.OpenForms.OfType(Of frmAbout).Single()
-                           version = Ctl(about, "lblVersion").Text
+                           Dim lbl As Label = Ctl(about, "lblVersion"), bmp As New Drawing.Bitmap(lbl.Width, lbl.Height)
+                           version = lbl.Text
+                           lbl.DrawToBitmap(bmp, lbl.ClientRectangle)
+                           drawn = Enumerable.Range(0, bmp.Width * bmp.Height).Any(Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).GetBrightness() < 0.5)
                            closeShown = Ctl(about, "cmdClose").Visible
                            Click(about, "cmdClose_Click")
                            aboutGone = about.IsDisposed
@@ -284,6 +288,7 @@ Public Class JobTests
                            mainGone = Not fm.Visible
                        End Sub)
         Assert.Equal(FileVersionInfo.GetVersionInfo(Asm.Location).FileVersion & "", version & "")
+        Assert.True(drawn, "version drawn")
         Assert.True(closeShown AndAlso aboutGone AndAlso mainGone)
         Assert.Empty(seen)
     End Sub
