@@ -11,6 +11,11 @@ export TMPDIR=$tmp MONO_REGISTRY_PATH=$tmp/registry
 status=0
 for t in tests/*/bin/Debug/net48/*.Tests.dll; do
   runner=$(dirname "$t")/xunit.console.exe   # each test project copies the runner beside its tests
-  xvfb-run -a mono "$runner" "$t" -parallel none || status=1
+  # No domain unload at the end (Mono can hang aborting its timer thread there); should the runner still hang after
+  # writing its results, those results decide.
+  rc=0; timeout 1200 xvfb-run -a mono "$runner" "$t" -parallel none -noappdomain -xml "$tmp/results.xml" || rc=$?
+  if [ $rc = 124 ] && grep -q 'failed="0"' "$tmp/results.xml" 2>/dev/null && grep -q 'errors="0"' "$tmp/results.xml"; then rc=0; fi
+  [ $rc = 0 ] || status=1
+  rm -f "$tmp/results.xml"
 done
 exit $status
