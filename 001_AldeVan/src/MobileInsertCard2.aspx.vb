@@ -63,17 +63,14 @@ Public Class MobileInsertCard2
                 Label1.Visible = False
                 Act_List.Visible = False
                 Link1.Visible = False
+            ElseIf Session("Prj_val") = "" Then
+                ' A ProjectID already in session wins; a typed one is stored only when it was found.
+                Session("Prj_val") = Request("Txt_Prj")
             End If
             cn.Close()
             cn = Nothing
             cmd3 = Nothing
 
-        End If
-
-        ' A ProjectID already in session wins over a typed one. The typed ID is stored only when
-        ' the key is empty or missing.
-        If Session("Prj_val") = "" Then
-            Session("Prj_val") = Request("Txt_Prj")
         End If
 
     End Sub

@@ -62,23 +62,21 @@ Public Class MobileInsertCard3
             ' as missing.
             If (sActDesc = Nothing) Then
                 Me.lbl_msg.Text = "Error! Activity does not Exist."
+                Me.Link2.Visible = True
                 Me.Label1.Visible = False
                 Me.Label2.Visible = False
                 Me.bhrs.Visible = False
                 Me.Link1.Visible = False
                 Me.Command2.Visible = False
+            ElseIf Me.Session("Act_val") = "" Then
+                ' Act_val is only filled when empty and with an activity that was found, so the first
+                ' activity found stays in the session.
+                Me.Session("Act_val") = Me.Request("Txt_Act")
             End If
             objCnX.Close()
             objCMD = Nothing
 
 
-        End If
-
-
-        ' Act_val is only filled when empty, so the first activity entered stays in the session.
-        ' Later entries are looked up but not stored.
-        If Me.Session("Act_val") = "" Then
-            Me.Session("Act_val") = Me.Request("Txt_Act")
         End If
 
 

@@ -28,7 +28,7 @@ Partial Public Class frm_MobileInsert0
 
     ''' <summary>
     ''' Exp_val is kept in session so the expense from the first request stays in use on later
-    ''' postbacks; Txt_Exp only fills it while it is empty.
+    ''' postbacks; Txt_Exp only fills it while it is empty, with an expense that was found.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -64,18 +64,15 @@ Partial Public Class frm_MobileInsert0
                 txt_des.Visible = False
                 Link1.Visible = False
                 Command1.Visible = False
+            ElseIf Session.Item("Exp_val") = "" Then
+                ' Only an ExpID that was found is stored.
+                Session.Item("Exp_val") = Request("Txt_Exp")
             End If
 
             ds = Nothing
 
             cnERPSuite.Close()
             objCmd = Nothing
-        End If
-
-
-        ' This runs after the lookup, so an ID just reported as missing is still stored.
-        If Session.Item("Exp_val") = "" Then
-            Session.Item("Exp_val") = Request("Txt_Exp")
         End If
 
     End Sub

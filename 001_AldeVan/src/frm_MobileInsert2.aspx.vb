@@ -62,14 +62,12 @@ Public Class frm_MobileInsert2
                 Label1.Visible = False
                 Exp_List.Visible = False
                 Link1.Visible = False
+            ElseIf Session("Prj_val") = "" Then
+                ' Only the first project found is kept. A later Txt_Prj does not replace a stored value.
+                Session("Prj_val") = Request("Txt_Prj")
             End If
             DBconn.Close()
             prj_cmd = Nothing
-        End If
-
-        ' Only the first project entered is kept. A later Txt_Prj does not replace a stored value.
-        If Session("Prj_val") = "" Then
-            Session("Prj_val") = Request("Txt_Prj")
         End If
     End Sub
 

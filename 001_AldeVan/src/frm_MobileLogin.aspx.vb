@@ -326,6 +326,7 @@ Partial Public Class Frm_MobileLogin
 						Session("gsMessage") += " Number of Employees marked as Web Users = " + CStr(Session("giBQWebUsers")) + vbLf
 						Session("gsMessage") += " If you like to purchase additional licenses, please call " + vbLf
 						Session("gsMessage") += " BRINOMEX Software at 310-555-0142.  " + vbLf
+						lblStatus.Text = Session("gsMessage")
 
 						Return False ' Numbers of user exceeded
 					Else
@@ -360,6 +361,7 @@ Partial Public Class Frm_MobileLogin
 								Session("gsMessage") += " Number of users currently logged = " + CStr(liErr) + vbLf
 								Session("gsMessage") += " If you like to purchase additional licenses, please call " + vbLf
 								Session("gsMessage") += " BRINOMEX Software at 310-555-0142.  " + vbLf
+								lblStatus.Text = Session("gsMessage")
 
 								Return False
 

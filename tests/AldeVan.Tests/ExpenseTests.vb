@@ -301,6 +301,28 @@ Public Class ExpenseTests
         Assert.Equal(1, CInt(Site.Scalar("SELECT COUNT(*) FROM ExpenseLog WHERE EmployeeID LIKE 'EB%'")))
     End Sub
 
+    ' A refused project or expense ID is not kept: typed again, the entry is saved on the one found.
+    <Fact>
+    Public Sub AddPages_RetryAfterRefusedProjectAndExpense()
+        Dim b As Browser = LogIn("ERTRY")
+        b.Get("frm_MobileInsert1.aspx?Date=3/3/2026")
+        Follow(b, "Type a project ID")
+        b.Submit("Txt_Prj", "ZZ", "ok", "Next")
+        Assert.Contains("Error! Project does not Exist.", b.Text)
+        Follow(b, "Pick the project again")
+        Follow(b, "Type a project ID")
+        b.Submit("Txt_Prj", "P200", "ok", "Next")
+        Follow(b, "Type an expense ID")
+        b.Submit("Txt_Exp", "XYZ", "Command1", "Next")
+        Assert.Contains("Error! Expense does not Exist.", b.Text)
+        Follow(b, "Pick the expense again")
+        Follow(b, "Type an expense ID")
+        b.Submit("Txt_Exp", "HOTEL", "Command1", "Next")
+        FinishEntry(b, "Stay", "1", "100", "0")
+        Dim r = Assert.Single(Entries("ERTRY"))
+        Assert.Equal({"P200", "HOTEL", "Stay"}, {r(0), r(1), r(2)})
+    End Sub
+
     ' The edit and delete pages refuse a bad date, project, expense, units value and a blank or unknown search.
     <Fact>
     Public Sub EditAndDeletePages_RefuseBadValues()

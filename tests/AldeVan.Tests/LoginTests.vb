@@ -71,7 +71,7 @@ Public Class LoginTests
         Loop Until CStr(m.Invoke(page, {"D", "BRINOMEX", Crypt})) = pw
     End Function
 
-    ' With all paid users (5) logged on, a licensed copy refuses the user; an evaluation copy lets them in without a user log.
+    ' With all paid users (5) logged on, a licensed copy refuses the user with the counts; an evaluation copy lets them in without a user log.
     <Fact>
     Public Sub Login_UserCountCappedByPaidUsers()
         Site.AddUser("UC")
@@ -80,6 +80,7 @@ Public Class LoginTests
             Dim b As New Browser(Site)
             b.Login("UC")
             Assert.EndsWith("/Seed.aspx", b.Url.Split("?"c)(0))
+            Assert.Contains("Number of purchased licenses = 5 Number of users currently logged = 5", b.Text)
             b.Login("UC", evalDays:=10)
             Assert.EndsWith("/MobileTimeCard.aspx", b.Url)
             Assert.Equal(0, UserRows("UC"))

@@ -207,6 +207,31 @@ Public Class TimeEntryTests
         Assert.Contains("Error! Enter a Valid Number.", b.Text)
     End Sub
 
+    ' A refused project or activity ID is not kept: typed again from the refusal's link, the entry is saved on the one found.
+    <Fact>
+    Public Sub AddPages_RetryAfterRefusedProjectAndActivity()
+        Dim b As Browser = User("RTRY")
+        b.Get("MobileInsertCard.aspx?Form2=True")
+        b.Submit("Idate", "1/12/2026")
+        Follow(b, "Type a project ID")
+        b.Submit("Txt_Prj", "ZZ")
+        Assert.Contains("Error! Project does not Exist.", b.Text)
+        Follow(b, "Type the project ID again")
+        b.Submit("Txt_Prj", "P2")
+        Follow(b, "Type an activity ID")
+        b.Submit("Txt_Act", "ZZZ")
+        Assert.Contains("Error! Activity does not Exist.", b.Text)
+        Follow(b, "Type the activity ID")
+        b.Submit("Txt_Act", "DES")
+        b.Submit("bhrs", "1")
+        b.Submit("ahrs", "1")
+        b.Submit("Txt_Descp", "Typed")
+        Follow(b, "Save this time entry")
+        Assert.Contains("Time Entry Entered Successfully!!", b.Text)
+        Dim r As Object() = Entries("RTRY").Single()
+        Assert.Equal({"P2", "DES", 130.0, 65.0, "Pier two"}, {r(0), r(1), r(10), r(11), r(12)})
+    End Sub
+
     ' Rates: the activity's rates when the project's switch is on, else the fee schedule line matching the activity and
     ' the employee (here through the employee's group), else the employee's; overtime raises a rate, never lowers it.
     <Fact>
