@@ -1144,7 +1144,7 @@ SUCCESS:
     End Sub
 
     Private Sub lnkUpdates_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkUpdates.LinkClicked
-        gp_GetUpdates(False)
+        gp_GetUpdates(True)
     End Sub
 
     Private Sub cmdAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAbout.Click

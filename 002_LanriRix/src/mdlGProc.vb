@@ -472,7 +472,7 @@ Module mdlGProc
         Loop
 
 
-        If MessageOnly = False Then MsgBox("You are using the latest version of BillQuick Mobile 2008.", vbInformation, "Message")
+        MsgBox("You are using the latest version of BillQuick Mobile 2008.", vbInformation, "Message")
 
     End Sub
     Public Function gf_GetWebDoc(ByVal URL As String, Optional ByVal UseProxy As Boolean = False, _

@@ -235,17 +235,26 @@ Public Class JobTests
         Return {v.FileMajorPart, v.FileMinorPart, v.FileBuildPart}
     End Function
 
+    ' Clicks "check for updates" on the main window; returns the update notice it shows, if any.
+    Friend Shared Function CheckForUpdates(ByVal fm As frmWebiServer) As frmUpdate
+        Mem(fm, "lnkUpdates_LinkClicked", fm, New LinkLabelLinkClickedEventArgs(Nothing))
+        Return Application.OpenForms.OfType(Of frmUpdate).SingleOrDefault()
+    End Function
+
     <Fact>
-    Public Sub M9_UpdateNoticeThenDownloadWithProgress()
+    Public Sub M9_UpdateLinkShowsNoticeThenDownloadWithProgress()
         Dim site As String = Path.Combine(Path.GetTempPath(), "lrupd-" & Guid.NewGuid().ToString("N")), v = CurrentVersion()
         WriteManifest(site, v(0), v(1), v(2) + 1, "0", 200000)
         File.Delete(Path.Combine(AppDir(), "WMUpdate.exe"))
         Dim server As Process = StartUpdateSite(site)
-        Dim notice As String = "", progress As Integer, progressText As String = ""
+        Dim notice As String = "", progress As Integer, progressText As String = "", closedWithoutDownload As Boolean
         Try
             Dim seen = Run(Sub()
-                               Mem("mdlGProc", "gp_GetUpdates", True)
-                               Dim fu As frmUpdate = Application.OpenForms.OfType(Of frmUpdate).Single()
+                               Dim fm = OpenMain()
+                               Dim first As frmUpdate = CheckForUpdates(fm)
+                               Click(first, "cmdClose_Click")
+                               closedWithoutDownload = first.IsDisposed AndAlso Not File.Exists(Path.Combine(AppDir(), "WMUpdate.exe"))
+                               Dim fu As frmUpdate = CheckForUpdates(fm)
                                notice = Ctl(fu, "txtMessage").Text
                                Dim watch As New OnPump(Sub()
                                                            For Each m In Application.OpenForms.OfType(Of msgForm)()
@@ -261,6 +270,7 @@ Public Class JobTests
         Finally
             server.Kill()
         End Try
+        Assert.True(closedWithoutDownload)
         Assert.Contains("Upgrade Version available = " & v(0) & "." & v(1) & "." & (v(2) + 1), notice)
         Assert.Equal(200000, New FileInfo(Path.Combine(AppDir(), "WMUpdate.exe")).Length)
         Assert.True(progress > 0)

@@ -92,19 +92,19 @@ Public Class RuleTests
         Dim offered As New List(Of Boolean), seen As List(Of String)
         Try
             seen = Run(Sub()
+                           Dim fm = OpenMain()
                            For Each m In {({v(0), v(1), v(2), 0}), ({v(0) + 1, v(1), v(2), 0}), ({v(0), v(1), v(2) + 1, 1}), ({v(0), v(1), v(2) + 1, 0})}
                                JobTests.WriteManifest(site, m(0), m(1), m(2), CStr(m(3)))
-                               Mem("mdlGProc", "gp_GetUpdates", True)
-                               offered.Add(Application.OpenForms.OfType(Of frmUpdate).Any())
+                               offered.Add(JobTests.CheckForUpdates(fm) IsNot Nothing)
                            Next
-                           JobTests.WriteManifest(site, v(0), v(1), v(2), "0")
-                           Mem("mdlGProc", "gp_GetUpdates", False)
                        End Sub)
         Finally
             server.Kill()
         End Try
         Assert.Equal({False, False, False, True}, offered)
-        Assert.StartsWith("You are using the latest version of ", seen.Single())
+        ' The same build and a newer major version with no newer build are the latest; a newer final build says nothing.
+        Assert.Equal(2, seen.Count)
+        Assert.True(seen.All(Function(s) s.StartsWith("You are using the latest version of ")))
     End Sub
 
     <Fact>
@@ -122,7 +122,7 @@ Public Class RuleTests
                                                         f.BeginInvoke(New MethodInvoker(Sub() Click(f, "cmdCancel_Click")))
                                                     End Sub)
                            Application.AddMessageFilter(filter)
-                           Mem("mdlGProc", "gp_GetUpdates", False)
+                           Click(JobTests.CheckForUpdates(OpenMain()), "cmdDownload_Click")
                            Application.RemoveMessageFilter(filter)
                        End Sub, "Yes")
         Finally
