@@ -194,7 +194,7 @@ Public Class frmWebiServer
         Dim ls_SQL, ls_DBName As String
         Dim lcn_connection As OleDb.OleDbConnection
 
-        If txtServerName.Text.Trim() = "" Or txtSaID.Text.Trim() = "" Then Exit Sub
+        If txtServerName.Text.Trim() = "" Or (txtSaID.Text.Trim() = "" And Not chkUseWinAuth.Checked) Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         lcn_connection = New OleDb.OleDbConnection
         On Error Resume Next
@@ -394,6 +394,7 @@ SUCCESS:
                 End If
             Loop
 
+            FileClose(x)
             x = FreeFile()
             ' Now write the password to the file.
             FileOpen(x, lf, OpenMode.Output)
@@ -494,7 +495,9 @@ SUCCESS:
             End If
 
             Cursor.Current = Cursors.Default
-        Catch
+        Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MessageBox.Show("An error occured while verifying the database." & vbCrLf & "Error:" & ex.Message(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
     Private Sub fp_CheckWebUserTable()
@@ -930,12 +933,12 @@ SUCCESS:
             Try
                 sr = New StreamReader(File.OpenRead(txtWebFolder.Text & "Web.Config"))
                 webSettingsXML = sr.ReadToEnd()
-            Catch
             Finally
-                sr.Close()
+                If sr IsNot Nothing Then sr.Close()
             End Try
             startPos = (InStr(webSettingsXML, "<appSettings>")) - 1
-            endPos = InStr(webSettingsXML, "</configuration>")
+            endPos = InStr(webSettingsXML, "</appSettings>") + Len("</appSettings>") - 1
+            Dim lsAfterAppSettings As String = webSettingsXML.Substring(endPos)
             webSettingsXML = webSettingsXML.Remove(startPos, webSettingsXML.Length - startPos)
             xmlAddream = xmlAddream & "<appSettings>" & vbCrLf
             ' data provider by user
@@ -998,7 +1001,7 @@ SUCCESS:
             xmlAddream = xmlAddream & "<add key='ProdCode' value = '" & gp_CheckCrypt(gs_ProdCode) & "' />" & vbCrLf
             xmlAddream = xmlAddream & "<add key='MaximumRecords' value='1000' />" & vbCrLf
             xmlAddream = xmlAddream & "<add key='ProjectControl' value='" & CInt(chkProjectControl.Checked) & "' />" & vbCrLf
-            xmlAddream = xmlAddream & "</appSettings>" & vbCrLf & "</configuration>"
+            xmlAddream = xmlAddream & "</appSettings>" & lsAfterAppSettings
             webSettingsXML = webSettingsXML.Trim
             webSettingsXML = webSettingsXML.Insert(webSettingsXML.Length, xmlAddream)
             sw = Nothing
@@ -1312,18 +1315,22 @@ SUCCESS:
     End Sub
 
     Private Sub pctNxt_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctNxt.MouseMove
+        If pctNxt.Image IsNot Nothing Then pctNxt.Image.Dispose()
         pctNxt.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/next1glow.gif")
     End Sub
 
     Private Sub pctNxt_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctNxt.MouseLeave
+        If pctNxt.Image IsNot Nothing Then pctNxt.Image.Dispose()
         pctNxt.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/next1.gif")
     End Sub
 
     Private Sub pctPrev_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctPrev.MouseMove
+        If pctPrev.Image IsNot Nothing Then pctPrev.Image.Dispose()
         pctPrev.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/Previous1glow.gif")
     End Sub
 
     Private Sub pctPrev_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctPrev.MouseLeave
+        If pctPrev.Image IsNot Nothing Then pctPrev.Image.Dispose()
         pctPrev.Image = System.Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "/Previous1.gif")
     End Sub
 

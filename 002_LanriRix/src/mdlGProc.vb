@@ -421,12 +421,13 @@ Module mdlGProc
                 jrecomendation = s(21)
                 jspecialproc = s(23)
             End If
+            If UBound(s) < 23 OrElse Not (IsNumeric(JVersion) And IsNumeric(JRevision) And IsNumeric(Build)) Then Exit Sub
 
             vb_MajorVer = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMajorPart
             vb_MinorVer = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMinorPart
             vb_BuildVer = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileBuildPart
 
-            If CInt(JVersion) >= CInt(vb_MajorVer) And CInt(JRevision) >= CInt(vb_MinorVer) And CInt(Build) > CInt(vb_BuildVer) Then
+            If New Version(CInt(JVersion), CInt(JRevision), CInt(Build)) > New Version(CInt(vb_MajorVer), CInt(vb_MinorVer), CInt(vb_BuildVer)) Then
                 If jfinalversion <> "1" Then
                     SQLstr = ""
 
@@ -485,14 +486,15 @@ Module mdlGProc
         Dim webresp As System.Net.WebResponse
         Dim prxy As System.Net.WebProxy
         Dim FileReader As IO.StreamReader
+        Dim ts As IO.FileStream = Nothing
+        Dim s As IO.Stream = Nothing
+        Dim objMsg As msgForm = Nothing
 
 
         Try
             Dim strContent As Byte()
             strContent = New [Byte](999) {}
             Dim BytesRead As Integer
-            Dim ts As IO.FileStream
-            Dim s As IO.Stream
             Dim Cancelled As Boolean = False
 
 
@@ -520,7 +522,7 @@ Module mdlGProc
 
                 ts = New IO.FileStream(APP_PATH + "\WMUpdate.exe", IO.FileMode.Create)
                 s = webresp.GetResponseStream()
-                Dim objMsg As New msgForm
+                objMsg = New msgForm
                 objMsg.cmdCancel.Visible = True
                 objMsg.Text1.Visible = False
                 objMsg.pbconv.Visible = False
@@ -568,13 +570,16 @@ Module mdlGProc
 
             End If
 
-            FileReader = New IO.StreamReader(webresp.GetResponseStream(), System.Text.Encoding.UTF7)
+            FileReader = New IO.StreamReader(webresp.GetResponseStream(), System.Text.Encoding.UTF8)
             sContent = FileReader.ReadToEnd
             FileReader.Close()
 
             Return sContent
 
         Catch ex As Exception
+            If s IsNot Nothing Then s.Close()
+            If ts IsNot Nothing Then ts.Close()
+            If objMsg IsNot Nothing Then objMsg.Close()
             If MessageBox.Show("An unknown error occured while trying to download the update" & vbCrLf & _
                "Would You like to manually download this update from BRINOMEX Website ?", "Update Download Error", _
                MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then

@@ -67,14 +67,19 @@ Public Class JobTests
         Dim server As String = Path.GetDirectoryName(NewDb(name:="Acme.db"))
         NewDb(folder:=server, name:="Other.db")
         Sql(Path.Combine(server, "Other.db"), "DROP TABLE BQSTable;")
-        Dim names As String() = Nothing, coName As String = ""
+        Dim names As String() = Nothing, winAuthNames As String() = Nothing, coName As String = ""
         Dim seen = Run(Sub()
                            Dim fm = OpenMain()
                            CType(Ctl(fm, "chkSQLServer"), CheckBox).Checked = True
                            Click(fm, "chkSQLServer_Click")
                            Ctl(fm, "txtServerName").Text = server
-                           Ctl(fm, "txtSaID").Text = "sa"
                            Dim cmb As ComboBox = Ctl(fm, "cmbDatabaseNames")
+                           CType(Ctl(fm, "chkUseWinAuth"), CheckBox).Checked = True
+                           Ctl(fm, "txtSaID").Text = ""
+                           Click(fm, "cmbDatabaseNames_DropDown")
+                           winAuthNames = cmb.Items.Cast(Of String).ToArray()
+                           CType(Ctl(fm, "chkUseWinAuth"), CheckBox).Checked = False
+                           Ctl(fm, "txtSaID").Text = "sa"
                            Click(fm, "cmbDatabaseNames_DropDown")
                            names = cmb.Items.Cast(Of String).ToArray()
                            cmb.Text = "Acme"
@@ -82,6 +87,7 @@ Public Class JobTests
                            coName = Ctl(fm, "lblCoName").Text
                        End Sub)
         Assert.Equal({"Acme"}, names)
+        Assert.Equal({"Acme"}, winAuthNames)
         Assert.Equal("Company Name : Acme Co", coName)
         Assert.EndsWith(" Time Lock verification failed.", seen.Single())
     End Sub
@@ -143,12 +149,14 @@ Public Class JobTests
         Assert.Equal({"E1", "E2", "E3"}, Sql(db, "SELECT EmployeeID FROM WebUsers WHERE Misc1 = 'BM08E' ORDER BY EmployeeID"))
     End Sub
 
-    ' A web folder holding a Web.Config with what comes before <appSettings> and an old <appSettings>.
+    Friend Const AfterAppSettings As String = "<location path=""Admin""><system.web><pages /></system.web></location>"
+
+    ' A web folder holding a Web.Config with what comes before and after <appSettings> and an old <appSettings>.
     Friend Shared Function NewWebFolder() As String
         Dim web As String = Path.Combine(Path.GetTempPath(), "lrweb-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(web)
         File.WriteAllText(Path.Combine(web, "Web.Config"), "<?xml version=""1.0""?>" & vbCrLf & "<configuration>" & vbCrLf & "<system.web><pages /></system.web>" & vbCrLf &
-                          "<appSettings><add key='DBName' value='old' /></appSettings>" & vbCrLf & "</configuration>")
+                          "<appSettings><add key='DBName' value='old' /></appSettings>" & vbCrLf & AfterAppSettings & vbCrLf & "</configuration>")
         Return web
     End Function
 
@@ -180,6 +188,7 @@ Public Class JobTests
         Assert.Equal({db, "JET", "0.50", "0", "-1", "2", "", "1000", "-1"}, {s("DBName"), s("DataProvider"), s("TimeIncr"), s("SkipEval"), s("AutoPost"), s("FirstDay"), s("Regkey"), s("MaximumRecords"), s("ProjectControl")})
         Assert.Equal("BM08E", Mem("mdlGProc", "DoDecrypt", s("ProdCode")))
         Assert.StartsWith("<?xml version=""1.0""?>" & vbCrLf & "<configuration>" & vbCrLf & "<system.web><pages /></system.web>", File.ReadAllText(Path.Combine(web, "Web.Config")))
+        Assert.EndsWith("</appSettings>" & vbCrLf & AfterAppSettings & vbCrLf & "</configuration>", File.ReadAllText(Path.Combine(web, "Web.Config")))
         Directory.Delete(web, True)
     End Sub
 
@@ -210,7 +219,7 @@ Public Class JobTests
     End Sub
 
     ' The update site's folder with a manifest offering version major.minor.build and a download of size bytes.
-    Friend Shared Sub WriteManifest(ByVal site As String, ByVal major As Integer, ByVal minor As Integer, ByVal build As Integer, ByVal final As String, Optional ByVal size As Integer = 0)
+    Friend Shared Sub WriteManifest(ByVal site As String, ByVal major As String, ByVal minor As Integer, ByVal build As Integer, ByVal final As String, Optional ByVal size As Integer = 0)
         Directory.CreateDirectory(Path.Combine(site, "UserService"))
         Directory.CreateDirectory(Path.Combine(site, "Downloads"))
         Dim values() As String = {major, minor, build, "http://updates.example/Downloads/WMUpdate.exe", final, "new", "sec", "1", "http://updates.example/log.htm", "Fixes.", "Recommended.", "None."}

@@ -93,18 +93,22 @@ Public Class RuleTests
         Try
             seen = Run(Sub()
                            Dim fm = OpenMain()
-                           For Each m In {({v(0), v(1), v(2), 0}), ({v(0) + 1, v(1), v(2), 0}), ({v(0), v(1), v(2) + 1, 1}), ({v(0), v(1), v(2) + 1, 0})}
+                           For Each m In {({v(0), v(1), v(2), 0}), ({v(0) + 1, 0, 0, 0}), ({v(0), v(1), v(2) + 1, 1}), ({v(0), v(1), v(2) + 1, 0})}
                                JobTests.WriteManifest(site, m(0), m(1), m(2), CStr(m(3)))
-                               offered.Add(JobTests.CheckForUpdates(fm) IsNot Nothing)
+                               Dim notice As frmUpdate = JobTests.CheckForUpdates(fm)
+                               offered.Add(notice IsNot Nothing)
+                               If notice IsNot Nothing Then notice.Close()
                            Next
+                           JobTests.WriteManifest(site, "x", v(1), v(2) + 1, "0")
+                           offered.Add(JobTests.CheckForUpdates(fm) IsNot Nothing)
                        End Sub)
         Finally
             server.Kill()
         End Try
-        Assert.Equal({False, False, False, True}, offered)
-        ' The same build and a newer major version with no newer build are the latest; a newer final build says nothing.
-        Assert.Equal(2, seen.Count)
-        Assert.True(seen.All(Function(s) s.StartsWith("You are using the latest version of ")))
+        Assert.Equal({False, True, False, True, False}, offered)
+        ' Only the same version is the latest; a newer final build and a notice without a version number say nothing.
+        Assert.Equal(1, seen.Count)
+        Assert.StartsWith("You are using the latest version of ", seen(0))
     End Sub
 
     <Fact>
