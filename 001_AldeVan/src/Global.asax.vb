@@ -91,7 +91,7 @@ Public Class [Global]
         ' Closing here ends the connection shared by the whole session, so it has to come after
         ' the delete.
         an_cmd = Nothing
-        an_cn.Close()
+        If an_cn IsNot Nothing Then an_cn.Close()
         an_cn = Nothing
 
         Session("gs_ConnectString") = Nothing

@@ -45,6 +45,8 @@ Partial Public Class frm_MobileInsertSucc
         Dim iApproved As Integer
         Dim isSub As Integer
 
+        ' Nothing to save: the entry's values were cleared when an earlier load saved it.
+        If CStr(Session("Exp_val")) = "" Then Exit Sub
         ' A new key is made on every load, so each request that reaches the insert adds its own
         ' row.
         strID = GUID()
@@ -106,44 +108,51 @@ Partial Public Class frm_MobileInsertSucc
 
         Try
             If Session("gs_DataProvider") = "SQL" Then
-                ' ELPosted receives the Approved flag. The SQL provider takes the timestamp as a
-                ' quoted string, while the other branch uses # date delimiters.
+                ' ELPosted receives the Approved flag. Cost, markup, charge, units and the timestamp
+                ' are parameters.
                 strSQL = "INSERT INTO ExpenseLog(ELID,EmployeeID,ProjectID,ExpID,ELDescription, " _
                     & "ELCost,ELMarkup,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,Reimbursable,isSub ,LastUpdated) " _
                     & "VALUES(?,?, " _
-                    & " ?,?,?," & "  " & dblCost & "," & dblMU & "," & iBillable & ", " _
-                    & dblChgAmt & ", " & " ? ," & intELUnit & "," & iApproved & "," & " " & iReimbursable & " , " & isSub & ",'" & Now() & "')"
+                    & " ?,?,?," & "  ?,?," & iBillable & ", " _
+                    & "?, " & " ? ,?," & iApproved & "," & " " & iReimbursable & " , " & isSub & ",?)"
             Else
                 strSQL = "INSERT INTO ExpenseLog(ELID,EmployeeID,ProjectID,ExpID,ELDescription, " _
                     & "ELCost,ELMarkup,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,Reimbursable,isSub ,LastUpdated) " _
                     & "VALUES(?,?, " _
-                    & " ?,?,?," & "  " & dblCost & "," & dblMU & "," & iBillable & ", " _
-                    & dblChgAmt & ", " & " ? ," & intELUnit & "," & iApproved & "," _
-                    & " " & iReimbursable & "," & isSub & ",#" & Now() & "# ) "
+                    & " ?,?,?," & "  ?,?," & iBillable & ", " _
+                    & "?, " & " ? ,?," & iApproved & "," _
+                    & " " & iReimbursable & "," & isSub & ",? ) "
             End If
 
             objConnection.Open()
 
 
             ' OleDb binds parameters by position, not by name, so they must be added in the order
-            ' of the ? placeholders: ELID, EmployeeID, ProjectID, ExpID, ELDescription, ELDate.
+            ' of the ? placeholders: ELID, EmployeeID, ProjectID, ExpID, ELDescription, ELCost,
+            ' ELMarkup, ELChgAmt, ELDate, ELUnits, LastUpdated.
             Dim objCommand As OleDbCommand = New OleDbCommand(strSQL, objConnection)
             objCommand.Parameters.AddWithValue("@ELID", strID)
             objCommand.Parameters.AddWithValue("@EmployeeID", CStr(Session("UserID")) & "")
             objCommand.Parameters.AddWithValue("@ProjectID", strProjectID & "")
             objCommand.Parameters.AddWithValue("@ExpID", strExpenseID & "")
             objCommand.Parameters.AddWithValue("@ELDescription", strELDescription & "")
+            objCommand.Parameters.AddWithValue("@ELCost", dblCost)
+            objCommand.Parameters.AddWithValue("@ELMarkup", dblMU)
+            objCommand.Parameters.AddWithValue("@ELChgAmt", CDec(dblChgAmt))
             objCommand.Parameters.AddWithValue("@ELDate", strELDate & "")
+            objCommand.Parameters.AddWithValue("@ELUnits", intELUnit)
+            objCommand.Parameters.AddWithValue("@LastUpdated", Now())
             objCommand.ExecuteNonQuery()
             Label1.Text = "Expenses Entered Successfully!."
         Catch ex As Exception
             Label1.Text = "Error! Expense Entry not entered.Pls Retry."
+            Exit Sub
         Finally
             objConnection.Close()
         End Try
 
 
-        ' These values are cleared whether or not the insert succeeded.
+        ' These values are cleared once the insert succeeded; a failed one keeps them for the retry.
         Session("Prj_val") = ""
         Session("Billable") = ""
         Session("Reimbursable") = ""

@@ -58,13 +58,13 @@ Public Class MobileDeletecard
         Dim TEPosted As ObjectListField = New ObjectListField
         Dim cpText As ObjectListField = New ObjectListField
 
+        Dim mySQLConnection As OleDbConnection = Nothing
         Try
 
             Dim myDate As Object = Request.Item("Txt_date")
 
             Dim myDS As New DataSet
             Dim mySQL As String
-            Dim mySQLConnection As OleDbConnection = Nothing
             If IsDate(myDate) = False Then
                 Label3.Text = "The date you entered " & myDate & " is not valid."
                 Link3.Visible = True
@@ -100,6 +100,7 @@ Public Class MobileDeletecard
             If Not myDS.Tables("TimeEntry") Is Nothing Then
                 If myDS.Tables("TimeEntry").Rows.Count = 0 Then
                     Label3.Text = " No Record Found "
+                    mySQLConnection.Close()
 
                 Else
                     cpText.DataField = "MyText"
@@ -180,6 +181,7 @@ Public Class MobileDeletecard
 
         Catch ex As Exception
             Label3.Text = "Error!"
+            If mySQLConnection IsNot Nothing Then mySQLConnection.Close()
             Return
         End Try
 
@@ -198,10 +200,11 @@ Public Class MobileDeletecard
 
                 myUpdateQueryString = "DELETE FROM TimeEntry WHERE TEID = ? "
 
+                Dim mySQLConnection As OleDbConnection = Nothing
                 Try
 
                     Dim srvUpdateTimeEntry As String = Me.Session("gs_ConnectString")
-                    Dim mySQLConnection As New OleDbConnection(srvUpdateTimeEntry)
+                    mySQLConnection = New OleDbConnection(srvUpdateTimeEntry)
                     mySQLConnection.Open()
                     Dim myCommand As New OleDbCommand(myUpdateQueryString, mySQLConnection)
                     myCommand.Parameters.AddWithValue("@TEID", New Guid(Trim(Me.Session("TEID"))))
@@ -211,7 +214,8 @@ Public Class MobileDeletecard
                     myCommand = Nothing
                 Catch ex As Exception
 
-                    Response.Write("Error!")
+                    Label3.Text = "Error!"
+                    If mySQLConnection IsNot Nothing Then mySQLConnection.Close()
 
                 End Try
 

@@ -66,7 +66,8 @@ Public Class frm_MobileEdit0
 
             cn.Open()
             sc = New System.Data.OleDb.OleDbCommand(strselect, cn)
-            sc.Parameters.AddWithValue("ExpID", "" & Request.Item("Exp_Txt"))
+            ' The typed expense ID, else the one already chosen.
+            sc.Parameters.AddWithValue("ExpID", "" & If(Request.Item("Exp_Txt") <> "", Request.Item("Exp_Txt"), Session.Item("ExpID")))
 
             scanvar = sc.ExecuteScalar()
 
@@ -88,7 +89,7 @@ Public Class frm_MobileEdit0
                 txt_des.Text = z.Item("ExpDescription")
                 Session.Item("ExpCost") = z.Item("ExpCost")
                 Session.Item("MarkUp") = z.Item("ExpMarkup")
-                Session.Item("ExpID") = Request.Item("Exp_Txt")
+                If Request.Item("Exp_Txt") <> "" Then Session.Item("ExpID") = Request.Item("Exp_Txt")
 
 
                 z.Close()

@@ -51,6 +51,7 @@ Public Class MobileEditCard1_2
         RecordFound = mycommand.ExecuteScalar
         If RecordFound = Nothing Then
             lbl_avail.Text = "Project does not Exist."
+            cn.Close()
         Else
             Link1.Visible = False
             lbl_avail.Text = "Project ID:"
@@ -62,6 +63,7 @@ Public Class MobileEditCard1_2
             Find_List.DataValueField = "ProjectID"
 
             Find_List.DataBind()
+            cn.Close()
             cn = Nothing
             dst = Nothing
         End If

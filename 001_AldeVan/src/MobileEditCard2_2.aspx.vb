@@ -54,6 +54,7 @@ Public Class MobileEditCard2_2
         ' when no row matches.
         If card = Nothing Then
             lbl_avail.Text = "Activity does not Exist."
+            cn.Close()
         Else
             Link1.Visible = False
             lbl_avail.Text = "Activity ID:"
@@ -66,6 +67,7 @@ Public Class MobileEditCard2_2
             Find_List.DataTextField = "ActivityID"
             Find_List.DataValueField = "ActivityID"
             Find_List.DataBind()
+            cn.Close()
             cn = Nothing : ds = Nothing
         End If
     End Sub

@@ -221,20 +221,19 @@ Public Class MobileEditCard7
 
             Dim SQLstring As String
 
-            ' JET gets a #date# literal and TEID as a Guid parameter; other providers get a quoted
-            ' date and TEID as a "{...}" string.
+            ' JET gets TEID as a Guid parameter; other providers get TEID as a "{...}" string.
             If Session("gs_DataProvider") = "JET" Then
 
-                ' Only the "?" markers are parameters; hours, flags and rates go into the SQL
-                ' text, so parameter order is ProjectID, ActivityID, TEDesc, SelDate, ProjNamea,
-                ' TEID.
+                ' Flags go into the SQL text; hours, rates and the time are parameters, so parameter
+                ' order is ProjectID, ActivityID, bhrs, TEDesc, SelDate, ActBRa, ActCRa, ProjNamea,
+                ' ahrs, Now, TEID.
                 SQLstring = "UPDATE TimeEntry SET ProjectId = ?,ActivityID = ?, " &
-                          " TeHours = " & bhrs & ",TeDescription = ?, " &
+                          " TeHours = ?,TeDescription = ?, " &
                           " TeDate = ?,TeBill = " & num1 & ", " &
-                          " TeBillRate = " & ActBRa & ",TeCostRate = " & ActCRa & ", " &
+                          " TeBillRate = ?,TeCostRate = ?, " &
                           " ProjectName = ?,TEXtraWork = " & num3 & ", " &
-                          " TEOT = " & num2 & ",TEPosted= " & Flag2 & " , aHours = " & ahrs & ", " &
-                          " LastUpdated = #" & Now & "#" &
+                          " TEOT = " & num2 & ",TEPosted= " & Flag2 & " , aHours = ?, " &
+                          " LastUpdated = ?" &
                           " WHERE TEID = ? "
                 'GreatPlains does not require the modifiedby field.
                 myReadera.Close()
@@ -245,9 +244,14 @@ Public Class MobileEditCard7
                 Dim myCommandb As New OleDbCommand(SQLstring, myConnection)
                 myCommandb.Parameters.AddWithValue("?", ProjectID & "")
                 myCommandb.Parameters.AddWithValue("?", ActivityID & "")
+                myCommandb.Parameters.AddWithValue("?", bhrs)
                 myCommandb.Parameters.AddWithValue("?", TEDesc & "")
                 myCommandb.Parameters.AddWithValue("?", SelDate & "")
+                myCommandb.Parameters.AddWithValue("?", ActBRa)
+                myCommandb.Parameters.AddWithValue("?", ActCRa)
                 myCommandb.Parameters.AddWithValue("?", ProjNamea & "")
+                myCommandb.Parameters.AddWithValue("?", ahrs)
+                myCommandb.Parameters.AddWithValue("?", Now)
                 ' New Guid throws if Session("TEID") is not in a Guid format, ending in Catch.
                 myCommandb.Parameters.AddWithValue("?", New Guid(CStr(Session("TEID"))))
                 myCommandb.ExecuteNonQuery()
@@ -257,12 +261,12 @@ Public Class MobileEditCard7
             Else
 
                 SQLstring = "UPDATE TimeEntry SET ProjectId = ?,ActivityID = ?, " &
-                          " TeHours = " & bhrs & ",TeDescription = ?, " &
+                          " TeHours = ?,TeDescription = ?, " &
                           " TeDate = ?,TeBill = " & num1 & ", " &
-                          " TeBillRate = " & ActBRa & ",TeCostRate = " & ActCRa & ", " &
+                          " TeBillRate = ?,TeCostRate = ?, " &
                           " ProjectName = ?,TEXtraWork = " & num3 & ", " &
-                          " TEOT = " & num2 & ",TEPosted= " & Flag2 & " , aHours = " & ahrs & ", " &
-                          " LastUpdated = '" & Now & "' " &
+                          " TEOT = " & num2 & ",TEPosted= " & Flag2 & " , aHours = ?, " &
+                          " LastUpdated = ? " &
                           " WHERE TEID = ? "
 
                 myReadera.Close()
@@ -273,9 +277,14 @@ Public Class MobileEditCard7
                 Dim myCommandb As New OleDbCommand(SQLstring, myConnection)
                 myCommandb.Parameters.AddWithValue("?", ProjectID & "")
                 myCommandb.Parameters.AddWithValue("?", ActivityID & "")
+                myCommandb.Parameters.AddWithValue("?", bhrs)
                 myCommandb.Parameters.AddWithValue("?", TEDesc & "")
                 myCommandb.Parameters.AddWithValue("?", SelDate & "")
+                myCommandb.Parameters.AddWithValue("?", ActBRa)
+                myCommandb.Parameters.AddWithValue("?", ActCRa)
                 myCommandb.Parameters.AddWithValue("?", ProjNamea & "")
+                myCommandb.Parameters.AddWithValue("?", ahrs)
+                myCommandb.Parameters.AddWithValue("?", Now)
                 myCommandb.Parameters.AddWithValue("?", "{" & Session("TEID") & "}")
                 myCommandb.ExecuteNonQuery()
                 Label1.Text = "Time Entry was updated sucessfully!"

@@ -212,30 +212,33 @@ done:
                 BillRate = EmpBillRate
                 CostRate = EmpCostRate
             End If
-            ' JET takes the LastUpdated date between # signs, and other providers take it quoted.
-            ' CStr formats the numbers and Now() with the server's current culture.
+            ' Hours, rates and LastUpdated are parameters, so the server's culture does not change them.
             If Session("gs_DataProvider") = "JET" Then
-                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & CStr(strGUID) & "',?,  ?,?,   " & CStr(bHours) & ",?,? ,  " & CStr(TEBillable) & "," & CStr(BillRate) & "," & CStr(CostRate) & ", ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", " & CStr(aHours) & " ," & CStr(isSub) & ",#" & CStr(Now()) & "#) "
+                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & CStr(strGUID) & "',?,  ?,?,   ?,?,? ,  " & CStr(TEBillable) & ",?,?, ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", ? ," & CStr(isSub) & ",?) "
 
                 rsEmployeeProject.Close()
                 Conn.Close()
                 Conn.Open()
                 Dim Cmd2 As New OleDbCommand(tempSQlString, Conn)
-                ' Order must match the placeholders: EmployeeID, ProjectID, ActivityID,
-                ' TeDescription, TeDate, ProjectName. TeHours receives bHours, and the aHours
-                ' column receives aHours.
+                ' Order must match the placeholders: EmployeeID, ProjectID, ActivityID, bHours,
+                ' TeDescription, TeDate, BillRate, CostRate, ProjectName, aHours, Now.
                 Cmd2.Parameters.AddWithValue("?", EmployeeID & "")
                 Cmd2.Parameters.AddWithValue("?", ProjectID & "")
                 Cmd2.Parameters.AddWithValue("?", ActivityID & "")
+                Cmd2.Parameters.AddWithValue("?", bHours)
                 Cmd2.Parameters.AddWithValue("?", TEDescription & "")
                 Cmd2.Parameters.AddWithValue("?", TEDate & "")
+                Cmd2.Parameters.AddWithValue("?", BillRate)
+                Cmd2.Parameters.AddWithValue("?", CostRate)
                 Cmd2.Parameters.AddWithValue("?", ProjectName & "")
+                Cmd2.Parameters.AddWithValue("?", aHours)
+                Cmd2.Parameters.AddWithValue("?", Now())
                 Cmd2.ExecuteNonQuery()
 
                 lbl_insert.Text = "Time Entry Entered Successfully!!"
             Else
                 ' Else means MS SQL
-                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & CStr(strGUID) & "',?,  ?,?,   " & CStr(bHours) & ",?,? ,  " & CStr(TEBillable) & "," & CStr(BillRate) & "," & CStr(CostRate) & ", ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", " & CStr(aHours) & "," & CStr(isSub) & ",'" & CStr(Now()) & "') "
+                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & CStr(strGUID) & "',?,  ?,?,   ?,?,? ,  " & CStr(TEBillable) & ",?,?, ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", ?," & CStr(isSub) & ",?) "
 
                 rsEmployeeProject.Close()
                 Conn.Close()
@@ -244,9 +247,14 @@ done:
                 Cmd2.Parameters.AddWithValue("?", EmployeeID & "")
                 Cmd2.Parameters.AddWithValue("?", ProjectID & "")
                 Cmd2.Parameters.AddWithValue("?", ActivityID & "")
+                Cmd2.Parameters.AddWithValue("?", bHours)
                 Cmd2.Parameters.AddWithValue("?", TEDescription & "")
                 Cmd2.Parameters.AddWithValue("?", TEDate & "")
+                Cmd2.Parameters.AddWithValue("?", BillRate)
+                Cmd2.Parameters.AddWithValue("?", CostRate)
                 Cmd2.Parameters.AddWithValue("?", ProjectName & "")
+                Cmd2.Parameters.AddWithValue("?", aHours)
+                Cmd2.Parameters.AddWithValue("?", Now())
 
                 Cmd2.ExecuteNonQuery()
 

@@ -49,6 +49,7 @@ Public Class MobileInsertCard2_2
 
         If exist = Nothing Then
             lbl_avail.Text = "Activity does not Exist."
+            objConnection.Close()
         Else
             Link1.Visible = False
             lbl_avail.Text = "Activity ID:"

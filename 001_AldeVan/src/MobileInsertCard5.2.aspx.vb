@@ -86,11 +86,14 @@ Partial Class MobileInsertCard5
         Dim Cmd3 As New OleDbCommand(SQLString2, Conn)
         Cmd3.Parameters.AddWithValue("?", Session("Act_val") & "")
         Dim Dr3 As OleDbDataReader = Cmd3.ExecuteReader
-        Dr3.Read()
-        Txt_Descp.Text = Dr3("ActivityDescription")
-        Session("Act_Billable") = Dr3("ActivityBillable")
+        If Dr3.Read() Then
+            Txt_Descp.Text = Dr3("ActivityDescription")
+            Session("Act_Billable") = Dr3("ActivityBillable")
+        End If
+        Dr3.Close()
         Dr3 = Nothing
         Cmd3 = Nothing
+        Conn.Close()
         Conn = Nothing
     End Sub
 End Class

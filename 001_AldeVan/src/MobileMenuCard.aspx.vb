@@ -57,7 +57,13 @@ Public Class MobileMenuCard
             dr.Close()
 
         Catch objException As Exception
-
+            ' Security could not be read: nothing is granted.
+            Link7.Visible = False
+            Link3.Visible = False
+            Link2.Visible = False
+            Link4.Visible = False
+            Link5.Visible = False
+            Label4.Text = "Access Denied"
         Finally
             If Not (SecConn Is Nothing) Then
                 SecConn.Close()
@@ -72,7 +78,7 @@ Public Class MobileMenuCard
 
             ArraySettings = Split(Settings, "|", , CompareMethod.Binary)
 
-            If (ArraySettings.Length() < 4) Then
+            If (ArraySettings.Length() < 9) Then
                 strAccess = CType(0, String)
             Else
                 strAccess = CType(ArraySettings(8), String)
@@ -147,7 +153,13 @@ Public Class MobileMenuCard
                     End If
 
                 Catch objException As Exception
-
+                    ' The user's settings could not be read: nothing is granted.
+                    Link7.Visible = False
+                    Link3.Visible = False
+                    Link2.Visible = False
+                    Link4.Visible = False
+                    Link5.Visible = False
+                    Label4.Text = "Access Denied"
                 Finally
                     If Not (SecConn Is Nothing) Then
                         SecConn.Close()

@@ -98,27 +98,27 @@ Public Class frm_MobileUpdate
                 strSql = "UPDATE ExpenseLog SET ProjectId = ?," & _
                 "ExpID = ?, " & _
                 " ELDescription = ?," & _
-                "ELCost = " & dblELCost & ", " & _
-                " ELUnits = " & strELUnits & "," & _
+                "ELCost = ?, " & _
+                " ELUnits = ?," & _
                 "ELBillable = " & strELBill & ", " & _
-                "ELMarkUp = " & dblELMu & ", " & _
-                " ELChgAmt = " & dblFinalAmount & "," & _
+                "ELMarkUp = ?, " & _
+                " ELChgAmt = ?," & _
                 "ELDate = ?, " & _
                 " ELPosted= " & strELPosted & " , Reimbursable = " & strsReimbursable & ", " & _
-                " LastUpdated = '" & Now & "' " & _
+                " LastUpdated = ? " & _
                 " WHERE ELID = '{" & strELIDValue & "}' "
             Else
                 strSql = "UPDATE ExpenseLog SET ProjectId = ?," & _
                 "ExpID = ?, " & _
                 " ELDescription = ?," & _
-                "ELCost = " & dblELCost & ", " & _
-                " ELUnits = " & strELUnits & "," & _
+                "ELCost = ?, " & _
+                " ELUnits = ?," & _
                 "ELBillable = " & strELBill & ", " & _
-                "ELMarkUp = " & dblELMu & ", " & _
-                " ELChgAmt = " & dblFinalAmount & "," & _
+                "ELMarkUp = ?, " & _
+                " ELChgAmt = ?," & _
                 "ELDate = ?, " & _
                 " ELPosted= " & strELPosted & " , Reimbursable = " & strsReimbursable & ", " & _
-                " LastUpdated = #" & Now & "#" & _
+                " LastUpdated = ?" & _
                 " WHERE ELID = {" & strELIDValue & "} "
             End If
 
@@ -128,7 +128,12 @@ Public Class frm_MobileUpdate
             myCmd.Parameters.AddWithValue("@ProjectId", If(strProjectID, ""))
             myCmd.Parameters.AddWithValue("@ExpID", If(strExpID, ""))
             myCmd.Parameters.AddWithValue("@ELDescription", If(strELDes, ""))
+            myCmd.Parameters.AddWithValue("@ELCost", dblELCost)
+            myCmd.Parameters.AddWithValue("@ELUnits", strELUnits)
+            myCmd.Parameters.AddWithValue("@ELMarkUp", dblELMu)
+            myCmd.Parameters.AddWithValue("@ELChgAmt", CDec(dblFinalAmount))
             myCmd.Parameters.AddWithValue("@ELDate", If(strELDate, ""))
+            myCmd.Parameters.AddWithValue("@LastUpdated", Now)
 
 
             myCmd.ExecuteNonQuery()

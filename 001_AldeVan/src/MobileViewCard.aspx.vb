@@ -63,12 +63,12 @@ Partial Public Class MobileViewCard
         ' must stay in the same order as the placeholders in the SQL. The stored value is a letter
         ' plus "%", so "B%" matches any ActivityID starting with B.
         find_rec.Parameters.AddWithValue("ActivityID", CStr(Session("comm")) & "")
-        Dim rec_found As String
+        Dim rec_found As Object
         ' This returns only the first column (ProjectName) of the first row. It serves as an
         ' existence check, and it returns Nothing when no row matches.
         rec_found = find_rec.ExecuteScalar()
         ' Check records before going to the next screen, if no records, set default values.
-        If rec_found = Nothing Then
+        If rec_found Is Nothing Then
             ' With no rows, only the message and Link2 are shown, and the list is left unbound.
             Label2.Visible = True
             Label2.Text = " No Activity Found."

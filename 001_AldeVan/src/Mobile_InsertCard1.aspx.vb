@@ -96,6 +96,7 @@ Public Class MobileInsertCard1
             Prj_list.DataValueField = "ProjectID"
             Prj_list.DataBind()
 
+            conGetProjList.Close()
             conGetProjList = Nothing
             rsPrjList = Nothing
 
@@ -106,6 +107,7 @@ Public Class MobileInsertCard1
             Prj_list.DataValueField = "ProjectID"
             Prj_list.DataBind()
 
+            conGetProjList.Close()
             conGetProjList = Nothing
             rsPrjList = Nothing
 

@@ -43,6 +43,7 @@ Partial Public Class frm_MobileDelete1
         Dim oListVY11 As New ObjectListField()
         Dim oListVY12 As New ObjectListField()
         Dim oListVY13 As New ObjectListField()
+        Dim cn As OleDbConnection = Nothing
         Try
             Dim text1 As String = Request("Exp_text")
             If text1 = "" Then
@@ -62,7 +63,7 @@ Partial Public Class frm_MobileDelete1
 
             End If
             Dim gs_connectstring As String = Session.Item("gs_ConnectString")
-            Dim cn As New OleDbConnection(gs_connectstring)
+            cn = New OleDbConnection(gs_connectstring)
             Dim ds As New DataSet
             cn.Open()
             Dim myCmd As New OleDbCommand(myText, cn)
@@ -76,6 +77,7 @@ Partial Public Class frm_MobileDelete1
             If obj = vbNullString Then
                 Label1.Text = " No Record Found."
                 Link1.Visible = True
+                cn.Close()
                 myCmd = Nothing
                 Exit Sub
             End If
@@ -83,6 +85,7 @@ Partial Public Class frm_MobileDelete1
             ' to fill the table.
             Dim adp As New OleDbDataAdapter(myCmd)
             adp.Fill(ds, "ExpenseLog")
+            cn.Close()
             oListVY13.DataField = "MyText"
             oListVY13.Title = "Summary"
             oListVY2.DataField = "ProjectID"
@@ -138,6 +141,7 @@ Partial Public Class frm_MobileDelete1
         Catch ex As Exception
             Label1.Text = ex.Message
             Link1.Visible = True
+            If cn IsNot Nothing Then cn.Close()
         End Try
     End Sub
 
@@ -157,21 +161,24 @@ Partial Public Class frm_MobileDelete1
             Case "Delete"
                 Session.Item("ELID") = e.ListItem("ELID")
                 Dim sql As String = "DELETE FROM ExpenseLog WHERE ELID = ? "
+                Dim cnERPSuite As OleDbConnection = Nothing
                 Try
                     ' ELID must be GUID text. Anything else throws here, before the connection
-                    ' opens, and the catch below writes the error.
+                    ' opens, and the catch below shows "Error!".
                     Dim elid As New Guid(CStr(Session.Item("ELID")))
                     Dim gs_ConnectString As String = CStr(Session.Item("gs_ConnectString"))
-                    Dim cnERPSuite As New OleDbConnection(gs_ConnectString)
+                    cnERPSuite = New OleDbConnection(gs_ConnectString)
                     cnERPSuite.Open()
                     Dim objCMD As New OleDbCommand(sql, cnERPSuite)
                     objCMD.Parameters.AddWithValue("@ELID", elid)
                     objCMD.ExecuteNonQuery()
+                    cnERPSuite.Close()
                     ' Switches to the confirmation form only after the delete ran without an
                     ' exception.
                     ActiveForm = Me.frm_del
                 Catch ex As Exception
-                    Response.Write("Error!")
+                    Label1.Text = "Error!"
+                    If cnERPSuite IsNot Nothing Then cnERPSuite.Close()
                 End Try
 
             Case "Edit"

@@ -81,6 +81,7 @@ Public Class frm_MobileEdit1_1
             Prj_list.DataValueField = "ProjectID"
             Prj_list.DataBind()
 
+            conGetProjList.Close()
             conGetProjList = Nothing
             rsPrjList = Nothing
 
@@ -90,6 +91,7 @@ Public Class frm_MobileEdit1_1
             Prj_list.DataValueField = "ProjectID"
             Prj_list.DataBind()
 
+            conGetProjList.Close()
             conGetProjList = Nothing
             rsPrjList = Nothing
 

@@ -53,6 +53,7 @@ Partial Public Class frm_MobileEdit1_2
         Dim IDFound As String = cmdExist.ExecuteScalar
         If IDFound = Nothing Then
             lbl_avail.Text = "Project does not Exist."
+            objConnect.Close()
         Else
             Link1.Visible = False
             lbl_avail.Text = "Project ID:"
@@ -65,6 +66,7 @@ Partial Public Class frm_MobileEdit1_2
             Find_List.DataTextField = "ProjectID"
             Find_List.DataValueField = "ProjectID"
             Find_List.DataBind()
+            objConnect.Close()
             objConnect = Nothing
             objDataSet = Nothing
         End If

@@ -54,6 +54,7 @@ Public Class MobileEditCard2_1
         Act_list.DataValueField = "ActivityID"
         Act_list.DataBind()
 
+        cn.Close()
         cn = Nothing
         dts = Nothing
 

@@ -41,6 +41,7 @@ Public Class frm_MobileEdit2_1
         Exp_list.DataValueField = "ExpID"
         Exp_list.DataBind()
 
+        objconnection.Close()
         objconnection = Nothing
         objdataset = Nothing
     End Sub

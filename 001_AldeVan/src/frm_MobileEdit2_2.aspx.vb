@@ -49,6 +49,7 @@ Public Class frm_MobileEdit2_2
 
         If Defaultval = Nothing Then
             lbl_avail.Text = "ExpenseID does not Exist."
+            objconnection.Close()
         Else
 
             Link1.Visible = False
@@ -63,6 +64,7 @@ Public Class frm_MobileEdit2_2
             Find_List.DataTextField = "ExpID"
             Find_List.DataValueField = "ExpID"
             Find_List.DataBind()
+            objconnection.Close()
             objconnection = Nothing
             objdataset = Nothing
         End If

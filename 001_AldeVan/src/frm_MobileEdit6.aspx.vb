@@ -134,12 +134,14 @@ Public Class frm_MobileEdit6
                 List3.Items(SelIndex).Value = CStr(-1)
             End If
             Session("Reimbursable") = List3.Items(SelIndex).Value
+            Session("ELPaid") = List3.Items(SelIndex).Value
         Else
             List3.Items(SelIndex).Text = "Set EL = " & text(3)
             If List3.Items(SelIndex).Value = -1 Then
                 List3.Items(SelIndex).Value = CStr(0)
             End If
             Session("Reimbursable") = List3.Items(SelIndex).Value
+            Session("ELPaid") = List3.Items(SelIndex).Value
         End If
     End Sub
 

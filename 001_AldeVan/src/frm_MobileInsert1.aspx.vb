@@ -90,6 +90,7 @@ Public Class frm_MobileInsert1
                 Prj_list.DataValueField = "ProjectID"
                 Prj_list.DataBind()
 
+                conGetProjList.Close()
                 conGetProjList = Nothing
                 rsPrjList = Nothing
 
@@ -100,6 +101,7 @@ Public Class frm_MobileInsert1
                 Prj_list.DataValueField = "ProjectID"
                 Prj_list.DataBind()
 
+                conGetProjList.Close()
                 conGetProjList = Nothing
                 rsPrjList = Nothing
 

@@ -86,6 +86,7 @@ Public Class frm_MobileInsert2
         Exp_List.DataValueField = "ExpID"
         Exp_List.DataBind()
 
+        DBconn.Close()
         DBconn = Nothing
         ds = Nothing
     End Sub

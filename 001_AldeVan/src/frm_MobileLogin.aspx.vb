@@ -20,7 +20,7 @@ Partial Public Class Frm_MobileLogin
 	End Sub
 
 	Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		bn_login_Click(bn_login, System.EventArgs.Empty)
+		If Not IsPostBack Then bn_login_Click(bn_login, System.EventArgs.Empty)
 
 	End Sub
 	Private Sub bn_login_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bn_login.Click
@@ -36,6 +36,7 @@ Partial Public Class Frm_MobileLogin
 			lblStatus.Text = "BillQuick Mobile is  not configured.Please try again. If the Problem still persists then Contact Technical Support for more Assistance.Thank You!"
 			Exit Sub
 		End If
+		If Session("cnGlobal") IsNot Nothing Then Session("cnGlobal").Close()
 		Dim cnBQ As New System.Data.OleDb.OleDbConnection(Session("gs_ConnectString"))
 		cnBQ.Open()
 		Session("cnGlobal") = cnBQ
@@ -84,7 +85,7 @@ Partial Public Class Frm_MobileLogin
 				If ls_WinAuth.Trim = "0" Then
 					Session("gs_ConnectString") = "Provider=SQLOLEDB;Data Source=" & Configuration.ConfigurationSettings.AppSettings("ServerName") & _
 						";Initial Catalog=" & Configuration.ConfigurationSettings.AppSettings("InitialCatalog") & _
-						";User ID=BillQuickSQL;Password=YOUR_PASSWORD"
+						";" & System.Configuration.ConfigurationManager.ConnectionStrings("SQLLogin").ConnectionString
 				Else
 					Session("gs_ConnectString") = "Provider=SQLOLEDB;Data Source=" & Configuration.ConfigurationSettings.AppSettings("ServerName") & _
 						";Initial Catalog=" & Configuration.ConfigurationSettings.AppSettings("InitialCatalog") & _
@@ -299,10 +300,10 @@ Partial Public Class Frm_MobileLogin
 		Catch ex As Exception
 			Return False
 		Finally
-			If Not SecReader.IsClosed Then SecReader.Close()
+			If SecReader IsNot Nothing AndAlso Not SecReader.IsClosed Then SecReader.Close()
 			cnLC.Close()
 			cnLC.Dispose()
-			SecCommand.Dispose()
+			If SecCommand IsNot Nothing Then SecCommand.Dispose()
 		End Try
 	End Function
 	Private Function gf_UserLog(ByVal empID As String, ByVal fAction As String) As Boolean

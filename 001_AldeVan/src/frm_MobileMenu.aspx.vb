@@ -51,7 +51,13 @@ Partial Public Class frm_MobileMenu
             End While
             reader.Close()
         Catch a As System.Exception
-            Me.Response.Write(a)
+            ' Security could not be read: nothing is granted.
+            Link7.Visible = False
+            Link3.Visible = False
+            Link2.Visible = False
+            Link4.Visible = False
+            Link5.Visible = False
+            Label4.Text = "Access Denied"
         Finally
             If Not (MyConnection Is Nothing) Then
                 MyConnection.Close()
@@ -63,7 +69,7 @@ Partial Public Class frm_MobileMenu
 
             Dim strarray() As String = Split(Secsettings1, "|")
             Dim secvalue As String
-            If strarray.Length < 4 Then
+            If strarray.Length < 11 Then
                 secvalue = 0
             Else
                 secvalue = strarray(10)
@@ -129,6 +135,13 @@ Partial Public Class frm_MobileMenu
                         End If
                     End If
                 Catch ex As Exception
+                    ' The user's settings could not be read: nothing is granted.
+                    Link7.Visible = False
+                    Link3.Visible = False
+                    Link2.Visible = False
+                    Link4.Visible = False
+                    Link5.Visible = False
+                    Label4.Text = "Access Denied"
                 Finally
                     If Not (MyConnection Is Nothing) Then
                         MyConnection.Close()

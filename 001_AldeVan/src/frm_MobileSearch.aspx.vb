@@ -184,12 +184,13 @@ Public Class frm_MobileSearch
         Dim expDescription As New ObjectListField
         Dim ExpID As New ObjectListField
         Dim Edate As New ObjectListField
+        Dim myConnection As OleDb.OleDbConnection = Nothing
 
         Try
 
             Dim lsConnectString As String = CStr(Session("gs_ConnectString"))
 
-            Dim myConnection As New OleDb.OleDbConnection(lsConnectString)
+            myConnection = New OleDb.OleDbConnection(lsConnectString)
 
             Dim myDataset As New DataSet
 
@@ -275,6 +276,7 @@ Public Class frm_MobileSearch
             ' Every failure in the block ends here with this message, including connection errors
             ' and bad date input.
             lblMsg.Text = "Warning: You Have Entered Wrong Value for the Field"
+            If myConnection IsNot Nothing Then myConnection.Close()
         End Try
 
     End Sub

@@ -211,6 +211,7 @@ Public Class frm_MobileView
         If accName = vbNullString Then
             Me.Label2.Text = " No Expense Found."
             Me.Link2.Visible = True
+            MobConnection.Close()
             MobCommand = Nothing
             Exit Sub
         End If
@@ -220,6 +221,7 @@ Public Class frm_MobileView
         dsDataAdapter.SelectCommand.Parameters.AddWithValue("@comm", Session("comm") & "")
 
         dsDataAdapter.Fill(ds, "ExpenseLog")
+        MobConnection.Close()
 
 
         '******   The separate column

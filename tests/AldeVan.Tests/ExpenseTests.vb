@@ -92,6 +92,8 @@ Public Class ExpenseTests
         Assert.Contains("Reset EL = Reimbursable", b.Text)
         Follow(b, "Save the expense entry")
         Assert.Contains("Expenses Entered Successfully!", b.Text)
+        b.Get("MEntrySucc.aspx")
+        Assert.Equal(200, b.Status)
         Dim r = Assert.Single(Entries("EW9"))
         Assert.Equal({"P200", "HOTEL", "Hotel in Lyon", Today, 2.0, 120.0, 20.0, 291.84, -1L, 0L, -1L}, r.Select(Function(v) If(TypeOf v Is Integer, CLng(v), v)).ToArray())
     End Sub
@@ -131,6 +133,8 @@ Public Class ExpenseTests
         b.Submit("Proj_Txt", "P200", "Command1", "Next")
         Assert.Contains("value=""MILES""", b.Html)
         b.Submit("Exp_Txt", "MILES", "Command1", "Next")
+        b.Get("MobileEdit0.aspx")
+        Assert.Contains("value=""Mileage""", b.Html)
         b.Submit("txt_des", "Drive back", "Command1", "Next")
         Assert.Contains("value=""100""", b.Html)
         b.Submit("unit", "2.5", "Command1", "Next")
@@ -224,6 +228,12 @@ Public Class ExpenseTests
             Assert.Equal("Add,Edit,Search,View,Delete,Home", shown("0|0|0|0"))
             Site.Exec("UPDATE SecurityTable SET Settings = '0|0|0|0|0|0|0|0|1|1|0|1' WHERE EmployeeID = 'SUPERVISOR'")
             Assert.Equal("Add,Edit,Search,View,Delete,Home", shown("0|0|0|0"))
+            ' A short supervisor setting leaves the rights off; switched on for a user with no expense rights, none are granted.
+            Site.Exec("UPDATE SecurityTable SET Settings = '0|0|0|0|1' WHERE EmployeeID = 'SUPERVISOR'")
+            Assert.Equal("Add,Edit,Search,View,Delete,Home", shown("0|0|0|0"))
+            Site.Exec("UPDATE SecurityTable SET Settings = 'x|0|0|0|0|0|0|0|0|1|1|1' WHERE ModuleID = 0")
+            Site.Exec("DELETE FROM SecurityTable WHERE ModuleID = 10")
+            Assert.Equal("Home", shown("1|1|1|1"))
         Finally
             Site.Exec("DELETE FROM SecurityTable")
         End Try

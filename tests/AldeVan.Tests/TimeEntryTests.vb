@@ -84,6 +84,8 @@ Public Class TimeEntryTests
     <Fact>
     Public Sub W4_AddEntry()
         Dim b As Browser = User("W4")
+        b.Post("MobileInsertCard5.2.aspx", "ahrs", "3")
+        Assert.Contains("name=""Txt_Descp""", b.Html)
         b.Get("MobileMenuCard.aspx")
         Follow(b, "Add a time entry")
         Follow(b, Today.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture))
@@ -110,6 +112,12 @@ Public Class TimeEntryTests
         Dim b As Browser = User("W5")
         AddRow("W5", Guid.NewGuid().ToString(), "P1", "DRW", #3/4/2026#, 4)
         AddRow("W5", Guid.NewGuid().ToString(), "P2", "DES", #3/5/2026#, 2)
+        AddRow("W5", Guid.NewGuid().ToString(), "P3", "EST", #3/6/2026#, 1)
+        Site.Exec("UPDATE TimeEntry SET ProjectName = NULL WHERE ActivityID = 'EST'")
+        b.Get("MobileViewCard.aspx")
+        b.Submit("E", "E")
+        Assert.Contains("name=""olstTimeEntry"" value=""s0""", b.Html)
+        Assert.DoesNotContain("No Activity Found.", b.Text)
         b.Get("MobileViewCard.aspx")
         b.Submit("Q", "Q")
         Assert.Contains("No Activity Found.", b.Text)
@@ -276,6 +284,14 @@ Public Class TimeEntryTests
         Site.Exec("UPDATE SecurityTable SET Settings = '0|0|0|0|0|0|0|0|0' WHERE EmployeeID = 'SUPERVISOR'")
         b.Get("MobileMenuCard.aspx")
         Assert.Contains("Add a time entry", b.Text)
+        shown(Nothing)
+        ' A short supervisor setting leaves the rights off; switched on for a user with no time entry rights, none are granted.
+        Site.Exec("INSERT INTO SecurityTable (ModuleID, EmployeeID, Settings) VALUES (0, 'SUPERVISOR', '0|0|0|0|1'), (0, 'SEC', 'x|0|0|0|0|0|0|0|0|1')")
+        b.Get("MobileMenuCard.aspx")
+        Assert.Contains("Delete a time entry", b.Text)
+        Site.Exec("UPDATE SecurityTable SET Settings = '0|0|0|0|0|0|0|0|1' WHERE EmployeeID = 'SUPERVISOR'")
+        b.Get("MobileMenuCard.aspx")
+        Assert.Equal("MobileTimeCard.aspx", String.Join(" ", Regex.Matches(b.Html, "<a href=""([^""]*)"">").Cast(Of Match).Select(Function(m) m.Groups(1).Value)))
         shown(Nothing)
     End Sub
 
