@@ -118,7 +118,8 @@ Public Class ExpenseTests
     End Sub
 
     ' W11: the entry found, Edit, then date, project, expense, description and units; the update keeps the entry's cost
-    ' and markup and recomputes the charge: 2.5 x 0.5 = 1.25 + 10% = 1.375; the Posted flag switched off.
+    ' and markup and recomputes the charge: 2.5 x 0.5 = 1.25 + 10% = 1.375; the Posted flag switched off; Paid, switched
+    ' on, still shows on when the flags are shown again, and is switched off.
     <Fact>
     Public Sub W11_EditExpenseEntry()
         Dim b As Browser = LogIn("EW11")
@@ -140,6 +141,9 @@ Public Class ExpenseTests
         b.Submit("unit", "2.5", "Command1", "Next")
         b.Submit("cost", "0.5", "Command1", "Next")
         Choose(b, "List2", "Reset EL = Posted")
+        Choose(b, "List3", "Set EL = Paid")
+        b.Get("frm_MobileEdit6.aspx")
+        Choose(b, "List3", "Reset EL = Paid")
         Follow(b, "Save the changes")
         Assert.Contains("Expense Entry was updated sucessfully!", b.Text)
         Dim r = Assert.Single(Entries("EW11"))
