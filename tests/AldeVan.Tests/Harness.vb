@@ -15,6 +15,11 @@ Public Class WebSite
     Private Host As Process
 
     Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    ' lang: the LANG the host runs under (so the server's culture), else this machine's.
+    Friend Sub New(lang As String)
         SiteDir = Path.Combine(Path.GetTempPath(), "aldevan-test-" & Guid.NewGuid().ToString("N").Substring(0, 8))
         RunDir = SiteDir & "-run"
         CopyTree(Path.Combine(Repo, "001_AldeVan", "src"), SiteDir)
@@ -38,6 +43,7 @@ Public Class WebSite
         psi.RedirectStandardOutput = True
         psi.EnvironmentVariables("RUN_DIR") = RunDir
         psi.EnvironmentVariables("FCGI_PORT") = CStr(FreePort())
+        If lang IsNot Nothing Then psi.EnvironmentVariables("LANG") = lang
         Host = Process.Start(psi)
         Dim b As New Browser(Me)
         For i As Integer = 1 To 120

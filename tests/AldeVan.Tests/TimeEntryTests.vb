@@ -295,6 +295,34 @@ Public Class TimeEntryTests
         shown(Nothing)
     End Sub
 
+    ' Served under a culture with a comma decimal separator, editing and adding keep the hours and the fee schedule's
+    ' fractional rates.
+    <Fact>
+    Public Sub HoursAndRatesUnderACommaDecimalCulture()
+        Using s As New WebSite("de_DE.UTF-8")
+            s.AddUser("DE")
+            s.Exec("INSERT INTO Project (ProjectID, ProjectName, ProjectStatus, FSID, ACRateSwitch) VALUES ('P1', 'Plant one', 'Active', 'FS1', 0)")
+            s.Exec("INSERT INTO Activity (ActivityID, ActivityDescription, ActivityBillable, IsInActive) VALUES ('DES', 'Design', -1, 0)")
+            s.Exec("INSERT INTO FeeScheduleDetail (FSID, ActivityID, EmployeeID, FSBillRate, FSCostRate) VALUES ('FS1', 'DES', 'DE', 112.5, 62.75)")
+            s.Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ProjectName, ActivityID, TEDate, TEHours, aHours, TEDescription) " &
+                   "VALUES (?, 'DE', 'P1', 'Plant one', 'DES', '2026-12-14', 4, 4, 'Old text')", Guid.NewGuid().ToString())
+            Dim b As New Browser(s)
+            b.Login("DE")
+            b.Get("MobileDeleteCard0_1.aspx?menu=Edit")
+            b.Submit("Txt_date", "14.12.2026")
+            Pick(b, "P1 DES 4")
+            Pick(b, "Edit")
+            For Each f In {"Txt_date", "14.12.2026", "Proj_Txt", "P1", "Act_Txt", "DES", "bhrs_Txt", "3", "ahrs_txt", "3", "TeDes_txt", "Edited"}.Select(Function(v, i) New With {v, i}).GroupBy(Function(x) x.i \ 2)
+                b.Submit(f.First().v, f.Last().v)
+            Next
+            Follow(b, "Save the changes")
+            Assert.Contains("Time Entry was updated sucessfully!", b.Text)
+            Add(b, "15.12.2026", "P1", "DES", "2")
+            Assert.Contains("Time Entry Entered Successfully!!", b.Text)
+            Assert.Equal("3/112.5/62.75 2/112.5/62.75", String.Join(" ", s.Rows("SELECT TEHours, TEBillRate, TECostRate FROM TimeEntry ORDER BY TEDate").Rows.Cast(Of DataRow).Select(Function(r) String.Join("/", r.ItemArray.Select(Function(v) CDbl(v).ToString(Globalization.CultureInfo.InvariantCulture))))))
+        End Using
+    End Sub
+
     ' The date choices: today and the two days before, across month ends (leap year too) and the year end, served at
     ' those dates (libfaketime); a typed date goes on to the project list, a bad one is refused.
     <Fact>
