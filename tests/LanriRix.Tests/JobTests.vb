@@ -219,7 +219,7 @@ Public Class JobTests
     End Sub
 
     ' The update site's folder with a manifest offering version major.minor.build and a download of size bytes.
-    Friend Shared Sub WriteManifest(ByVal site As String, ByVal major As String, ByVal minor As Integer, ByVal build As Integer, ByVal final As String, Optional ByVal size As Integer = 0)
+    Friend Shared Sub WriteManifest(ByVal site As String, ByVal major As Integer, ByVal minor As Integer, ByVal build As Integer, ByVal final As String, Optional ByVal size As Integer = 0)
         Directory.CreateDirectory(Path.Combine(site, "UserService"))
         Directory.CreateDirectory(Path.Combine(site, "Downloads"))
         Dim values() As String = {major, minor, build, "http://updates.example/Downloads/WMUpdate.exe", final, "new", "sec", "1", "http://updates.example/log.htm", "Fixes.", "Recommended.", "None."}

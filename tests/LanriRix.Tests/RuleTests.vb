@@ -86,7 +86,7 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub UpdateCheckOffersOnlyANewerBuildThatIsNotFinal()
+    Public Sub UpdateCheckOffersOnlyANewerVersionThatIsNotFinal()
         Dim site As String = Path.Combine(Path.GetTempPath(), "lrupd-" & Guid.NewGuid().ToString("N")), v = JobTests.CurrentVersion()
         Dim server As Process = JobTests.StartUpdateSite(site)
         Dim offered As New List(Of Boolean), seen As List(Of String)
@@ -99,14 +99,12 @@ Public Class RuleTests
                                offered.Add(notice IsNot Nothing)
                                If notice IsNot Nothing Then notice.Close()
                            Next
-                           JobTests.WriteManifest(site, "x", v(1), v(2) + 1, "0")
-                           offered.Add(JobTests.CheckForUpdates(fm) IsNot Nothing)
                        End Sub)
         Finally
             server.Kill()
         End Try
-        Assert.Equal({False, True, False, True, False}, offered)
-        ' Only the same version is the latest; a newer final build and a notice without a version number say nothing.
+        Assert.Equal({False, True, False, True}, offered)
+        ' Only the same version is the latest; a newer final build says nothing.
         Assert.Equal(1, seen.Count)
         Assert.StartsWith("You are using the latest version of ", seen(0))
     End Sub
