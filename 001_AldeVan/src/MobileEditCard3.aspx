@@ -3,6 +3,6 @@
 	<mobile:Label id="Label1" runat="server" Text="Edit a time entry: billable hours" />
 	<mobile:TextBox id="bhrs_Txt" runat="server" />
 	<mobile:Command id="Command1" runat="server" Text="Next" />
-	<mobile:Link id="Link1" runat="server" Text="Choose another activity" NavigateUrl="frm_MobileEdit2_1.2.aspx" />
+	<mobile:Link id="Link1" runat="server" Text="Choose another activity" NavigateUrl="MobileEditCard2_1.aspx" />
 	<mobile:Label id="lbl_msg" runat="server" Text="" />
 </mobile:Form>

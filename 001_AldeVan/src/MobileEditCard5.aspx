@@ -1,5 +1,5 @@
 <%@ Page AutoEventWireup="false" Inherits="AldeVan.MobileEditCard5" %>
-<mobile:Form id="Form1" runat="server" Action="MobileMultiCard6.aspx">
+<mobile:Form id="Form1" runat="server" Action="MobileEditCard6.aspx">
 	<mobile:Label id="Label1" runat="server" Text="Edit a time entry: description" />
 	<mobile:TextBox id="TeDes_txt" runat="server" />
 	<mobile:Command id="Command1" runat="server" Text="Next" />

@@ -39,7 +39,7 @@ Public Class MobileEditCard2_1
 
         ' Copying back lets MobileEditCard2 restore the same project when it loads without
         ' Proj_Txt.
-        Session("sProjectID") = Session("ProjectID")  ' Session passed from mobileeditcard4
+        Session("sProjectID") = Session("ProjectID")  ' Session passed from MobileEditCard4
         cn.Open()
 
         ' Lists only active activities, and never more than nine.
