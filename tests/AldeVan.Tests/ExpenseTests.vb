@@ -1,7 +1,7 @@
 Imports System.Net
 Imports System.Text.RegularExpressions
 
-' W8–W12 (expense log) through the pages as served, each begun behind the login, then the rules they rest on.
+' The expense log through the pages as served, each begun behind the login, then the rules they rest on.
 Public Class ExpenseTests
     Implements IClassFixture(Of WebSite)
     Private ReadOnly Site As WebSite
@@ -61,9 +61,9 @@ Public Class ExpenseTests
         Follow(b, "Save the expense entry")
     End Sub
 
-    ' W8: the home card's expense link opens the menu with add, edit, search, view and delete (no security set).
+    ' The home card's expense link opens the menu with add, edit, search, view and delete (no security set).
     <Fact>
-    Public Sub W8_ExpenseMenu()
+    Public Sub ExpenseMenu()
         Dim b As Browser = LogIn("EW8")
         Follow(b, "Expense log")
         Assert.EndsWith("/frm_MobileMenu.aspx", b.Url)
@@ -72,10 +72,10 @@ Public Class ExpenseTests
         Next
     End Sub
 
-    ' W9: today from the date links, a recent or active project, an expense from the list, then description to flags;
+    ' Today from the date links, a recent or active project, an expense from the list, then description to flags;
     ' the success card inserts the row: 2 x 120 = 240, markup 20% = 48, tax 8% on the markup: 240 + 51.84.
     <Fact>
-    Public Sub W9_AddExpenseEntry()
+    Public Sub AddExpenseEntry()
         Dim b As Browser = LogIn("EW9")
         b.Get("frm_MobileInsert.aspx")
         b.Get(Regex.Match(b.Html, "href=""(frm_MobileInsert1\.aspx\?Date=[^""]*)""").Groups(1).Value)
@@ -98,10 +98,10 @@ Public Class ExpenseTests
         Assert.Equal({"P200", "HOTEL", "Hotel in Lyon", Today, 2.0, 120.0, 20.0, 291.84, -1L, 0L, -1L}, r.Select(Function(v) If(TypeOf v Is Integer, CLng(v), v)).ToArray())
     End Sub
 
-    ' W10: the view's letter command lists the entries whose expense ID starts with it, an entry shows its details;
+    ' The view's letter command lists the entries whose expense ID starts with it, an entry shows its details;
     ' the search finds entries by the field picked.
     <Fact>
-    Public Sub W10_ViewAndSearch()
+    Public Sub ViewAndSearchExpenseEntries()
         Dim b As Browser = LogIn("EW10")
         AddRow("EW10", "VAN", "Van hire", "2026-03-04", 1, 80, 0, 80)
         b.Get("frm_MobileView.aspx")
@@ -117,11 +117,11 @@ Public Class ExpenseTests
         Assert.EndsWith("/frm_MobileMenu.aspx", b.Url)
     End Sub
 
-    ' W11: the entry found, Edit, then date, project, expense, description and units; the update keeps the entry's cost
+    ' The entry found, Edit, then date, project, expense, description and units; the update keeps the entry's cost
     ' and markup and recomputes the charge: 2.5 x 0.5 = 1.25 + 10% = 1.375; the Posted flag switched off; Paid, switched
     ' on, still shows on when the flags are shown again, and is switched off.
     <Fact>
-    Public Sub W11_EditExpenseEntry()
+    Public Sub EditExpenseEntry()
         Dim b As Browser = LogIn("EW11")
         AddRow("EW11", "MILES", "Drive", "2026-03-04", 100, 0.5, 10, 55.5)
         b.Get("frm_MobileDelete.aspx")
@@ -150,9 +150,9 @@ Public Class ExpenseTests
         Assert.Equal({"P200", "MILES", "Drive back", New Date(2026, 3, 5), 2.5, 0.5, 10.0, 1.375, -1L, 0L, 0L}, r.Select(Function(v) If(TypeOf v Is Integer, CLng(v), v)).ToArray())
     End Sub
 
-    ' W12: the entries found by expense ID, one picked, Delete removes its row only.
+    ' The entries found by expense ID, one picked, Delete removes its row only.
     <Fact>
-    Public Sub W12_DeleteExpenseEntry()
+    Public Sub DeleteExpenseEntry()
         Dim b As Browser = LogIn("EW12")
         AddRow("EW12", "MEAL", "Lunch", "2026-03-04", 1, 25, 0, 0)
         AddRow("EW12", "MEAL", "Dinner", "2026-03-05", 1, 40, 0, 0)

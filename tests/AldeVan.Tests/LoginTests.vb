@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Runtime.Serialization
 
-' W1, W2, W13, W14 and the login's refusals, against the site served by scripts/start-web.sh.
+' Logging in, the home card, logging out, the session's end and the login's refusals, against the site served by scripts/start-web.sh.
 Public Class LoginTests
     Implements IClassFixture(Of WebSite)
     Private ReadOnly Site As WebSite
@@ -14,9 +14,9 @@ Public Class LoginTests
         Return CInt(Site.Scalar("SELECT COUNT(*) FROM BQUsers WHERE EmployeeID = ?", uid))
     End Function
 
-    ' W1: the login form's post reaches the licence check, which refuses here (no key, no evaluation date): no user log, no session.
+    ' The login form's post reaches the licence check, which refuses here (no key, no evaluation date): no user log, no session.
     <Fact>
-    Public Sub W1_LoginStopsAtLicenceCheck()
+    Public Sub LoginStopsAtLicenceCheck()
         Site.AddUser("W1")
         Dim b As New Browser(Site)
         b.Get("Default.aspx")
@@ -89,9 +89,9 @@ Public Class LoginTests
         End Try
     End Sub
 
-    ' W2: the home card shows the evaluation messages and links to both menus and to logging out; the user log row is there.
+    ' The home card shows the evaluation messages and links to both menus and to logging out; the user log row is there.
     <Fact>
-    Public Sub W2_HomeCard()
+    Public Sub HomeCard()
         Site.AddUser("W2")
         Dim b As New Browser(Site)
         b.Login("W2", evalDays:=10)
@@ -111,9 +111,9 @@ Public Class LoginTests
         Assert.Contains("Txt_Userid", b.Html)
     End Sub
 
-    ' W13: logging out removes the user's BQUsers row and ends the session.
+    ' Logging out removes the user's BQUsers row and ends the session.
     <Fact>
-    Public Sub W13_Logout()
+    Public Sub Logout()
         Site.AddUser("W13")
         Dim b As New Browser(Site)
         b.Login("W13")
@@ -125,10 +125,10 @@ Public Class LoginTests
         Assert.EndsWith("/Default.aspx", b.Url)
     End Sub
 
-    ' W14: when the session ends (here abandoned by MobileLogout.aspx), Session_End deletes the BQUsers rows of the
+    ' When the session ends (here abandoned by MobileLogout.aspx), Session_End deletes the BQUsers rows of the
     ' session's client address and closes the session's connection.
     <Fact>
-    Public Sub W14_SessionEndCleansUp()
+    Public Sub SessionEndCleansUp()
         Site.AddUser("W14")
         Dim b As New Browser(Site)
         b.Login("W14")

@@ -1,7 +1,7 @@
 Imports System.Net
 Imports System.Text.RegularExpressions
 
-' W3-W7 (time entries) and the rules they rest on, through the pages as served, from a session begun behind the login.
+' Time entries and the rules they rest on, through the pages as served, from a session begun behind the login.
 Public Class TimeEntryTests
     Implements IClassFixture(Of WebSite)
     Private ReadOnly Site As WebSite
@@ -69,9 +69,9 @@ Public Class TimeEntryTests
         Follow(b, "Save this time entry")
     End Sub
 
-    ' W3: the time-entry menu links to adding (by a listed or a typed date), viewing, editing, deleting and home.
+    ' The time-entry menu links to adding (by a listed or a typed date), viewing, editing, deleting and home.
     <Fact>
-    Public Sub W3_Menu()
+    Public Sub TimeEntryMenu()
         Dim b As Browser = User("W3")
         b.Get("MobileMenuCard.aspx")
         For Each link In {"MobileInsertCard.aspx", "MobileInsertCard.aspx?Form2=True", "MobileViewCard.aspx", "MobileDeleteCard0_1.aspx?menu=Edit",
@@ -80,9 +80,9 @@ Public Class TimeEntryTests
         Next
     End Sub
 
-    ' W4: a listed date, an active project, an active activity, hours, description and a flag make one TimeEntry row.
+    ' A listed date, an active project, an active activity, hours, description and a flag make one TimeEntry row.
     <Fact>
-    Public Sub W4_AddEntry()
+    Public Sub AddTimeEntry()
         Dim b As Browser = User("W4")
         b.Post("MobileInsertCard5.2.aspx", "ahrs", "3")
         Assert.Contains("name=""Txt_Descp""", b.Html)
@@ -106,9 +106,9 @@ Public Class TimeEntryTests
         Assert.Equal({"P2", "DES", Today, 2.5, 3.0, "Site plans", -1L, 0L, -1L, 0L, 130.0, 65.0, "Pier two"}, r.Take(13).ToArray())
     End Sub
 
-    ' W5: entries whose activity starts with the chosen letter, listed by project name; a pick shows its fields.
+    ' Entries whose activity starts with the chosen letter, listed by project name; a pick shows its fields.
     <Fact>
-    Public Sub W5_View()
+    Public Sub ViewTimeEntries()
         Dim b As Browser = User("W5")
         AddRow("W5", Guid.NewGuid().ToString(), "P1", "DRW", #3/4/2026#, 4)
         AddRow("W5", Guid.NewGuid().ToString(), "P2", "DES", #3/5/2026#, 2)
@@ -129,10 +129,10 @@ Public Class TimeEntryTests
         Assert.EndsWith("/MobileMenuCard.aspx", b.Url)
     End Sub
 
-    ' W6: an entry of a date, picked and edited (project found by prefix, activity from the list, hours, description,
+    ' An entry of a date, picked and edited (project found by prefix, activity from the list, hours, description,
     ' a flag) is updated in place; flags left alone keep their values; the rates follow the new project and activity.
     <Fact>
-    Public Sub W6_Edit()
+    Public Sub EditTimeEntry()
         Dim b As Browser = User("W6")
         Dim teid As String = Guid.NewGuid().ToString()
         AddRow("W6", teid, "P1", "DRW", #3/4/2026#, 4.5)
@@ -162,9 +162,9 @@ Public Class TimeEntryTests
         Assert.Equal({"P2", "DES", #3/6/2026#, 5.0, 6.0, "Edited", -1L, -1L, 0L, -1L, 130.0, 65.0, "Pier two", teid}, Entries("W6").Single())
     End Sub
 
-    ' W7: an entry of a date is removed with the Delete command; the other entries stay.
+    ' An entry of a date is removed with the Delete command; the other entries stay.
     <Fact>
-    Public Sub W7_Delete()
+    Public Sub DeleteTimeEntry()
         Dim b As Browser = User("W7")
         AddRow("W7", Guid.NewGuid().ToString(), "P1", "DRW", #3/4/2026#, 4.5)
         AddRow("W7", Guid.NewGuid().ToString(), "P2", "DES", #3/4/2026#, 2.5)
