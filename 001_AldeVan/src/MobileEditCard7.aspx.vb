@@ -52,7 +52,7 @@ Public Class MobileEditCard7
         Dim myConnString As String
         myConnString = Session("gs_ConnectString")
         Dim myConnection As New OleDbConnection(myConnString)
-        Dim num1, num2, num3, Flag2 As Integer
+        Dim BillFlag, OTFlag, XTFlag, PostFlag As Integer
 
         ' Any failure, including a session value that won't convert to a number, lands in Catch
         ' and is shown in Label1.
@@ -60,28 +60,28 @@ Public Class MobileEditCard7
             ' An empty or missing value counts as unset; Billable set on the flag page takes
             ' precedence over the entry's stored TEBill.
             If Session("Billable") <> "" Then
-                num1 = Session("Billable")
+                BillFlag = Session("Billable")
             Else
-                num1 = Session("TEBill")
+                BillFlag = Session("TEBill")
             End If
 
             ' Overtime, extra work and posted flags keep the entry's own values when unset.
             If Session("OT") <> "" Then
-                num2 = Session("OT")
+                OTFlag = Session("OT")
             Else
-                num2 = Session("TEOT")
+                OTFlag = Session("TEOT")
             End If
 
             If Session("XT") <> "" Then
-                num3 = Session("XT")
+                XTFlag = Session("XT")
             Else
-                num3 = Session("TEXT")
+                XTFlag = Session("TEXT")
             End If
 
             If Session("App") <> "" Then
-                Flag2 = Session("App")
+                PostFlag = Session("App")
             Else
-                Flag2 = Session("TEPost")
+                PostFlag = Session("TEPost")
             End If
 
             Dim EmployeeID As String
@@ -104,119 +104,119 @@ Public Class MobileEditCard7
             Dim TEDesc As String
             TEDesc = Session("TEDescription")
 
-            Dim FSIDa As String
-            Dim ProjNamea As String
-            Dim ProjBRa As Double
-            Dim ProjCRa As Double
-            Dim ProjACa As Integer
-            Dim ActBRa As Double
-            Dim ActCRa As Double
+            Dim FSID As String
+            Dim ProjectName As String
+            Dim EmpBillRate As Double
+            Dim EmpCostRate As Double
+            Dim ACRate As Integer
+            Dim BillRate As Double
+            Dim CostRate As Double
 
             'Have to establish rates base on Project first,then Activity.
-            Dim Qrya As String = "SELECT E.EmpBillRate,E.EmpCostRate,p.ProjectName, p.FSID,p.ACRateSwitch FROM Employee E, Project p,Activity a "
+            Dim EmpProjQry As String = "SELECT E.EmpBillRate,E.EmpCostRate,p.ProjectName, p.FSID,p.ACRateSwitch FROM Employee E, Project p,Activity a "
             ' There are no join conditions: a row comes back only when all three IDs exist, and
             ' the loop keeps the last row's values.
-            Qrya += " WHERE(E.EmployeeID = ? "
-            Qrya += " AND p.ProjectID = ? "
-            Qrya += " AND a.ActivityID= ?)"
+            EmpProjQry += " WHERE(E.EmployeeID = ? "
+            EmpProjQry += " AND p.ProjectID = ? "
+            EmpProjQry += " AND a.ActivityID= ?)"
             myConnection.Open()
-            Dim myCommanda As New OleDbCommand(Qrya, myConnection)
-            myCommanda.Parameters.AddWithValue("?", EmployeeID & "")
-            myCommanda.Parameters.AddWithValue("?", ProjectID & "")
-            myCommanda.Parameters.AddWithValue("?", ActivityID & "")
-            Dim myReadera As OleDbDataReader = myCommanda.ExecuteReader()
+            Dim myEmpProjCommand As New OleDbCommand(EmpProjQry, myConnection)
+            myEmpProjCommand.Parameters.AddWithValue("?", EmployeeID & "")
+            myEmpProjCommand.Parameters.AddWithValue("?", ProjectID & "")
+            myEmpProjCommand.Parameters.AddWithValue("?", ActivityID & "")
+            Dim myEmpProjReader As OleDbDataReader = myEmpProjCommand.ExecuteReader()
 
-            ' If nothing matches, FSIDa stays Nothing and the switch and rates stay 0, so the fee
+            ' If nothing matches, FSID stays Nothing and the switch and rates stay 0, so the fee
             ' schedule is skipped and the entry is saved with zero rates.
-            Do While myReadera.Read()
+            Do While myEmpProjReader.Read()
 
-                FSIDa = myReadera("FSID") & ""
+                FSID = myEmpProjReader("FSID") & ""
                 ' Appending "" turns DBNull into an empty string; for the numeric fields that
                 ' string then fails conversion and ends in Catch.
-                ProjBRa = myReadera("EmpBillRate") & ""
-                ProjCRa = myReadera("EmpCostRate") & ""
-                ProjNamea = myReadera("ProjectName") & ""
-                ProjACa = myReadera("ACRateSwitch") & ""
+                EmpBillRate = myEmpProjReader("EmpBillRate") & ""
+                EmpCostRate = myEmpProjReader("EmpCostRate") & ""
+                ProjectName = myEmpProjReader("ProjectName") & ""
+                ACRate = myEmpProjReader("ACRateSwitch") & ""
 
             Loop
-            myReadera.Close()
+            myEmpProjReader.Close()
             myConnection.Close()
 
             ' -1 is the VB True value: the activity's own rates replace the employee's.
-            If ProjACa = -1 Then 'Activity Rate Switch ON
-                Dim SQLStringj As String = "SELECT AC_CostRate, AC_BillRate FROM Activity WHERE ActivityID = ?"
+            If ACRate = -1 Then 'Activity Rate Switch ON
+                Dim ActRateSQL As String = "SELECT AC_CostRate, AC_BillRate FROM Activity WHERE ActivityID = ?"
 
-                Dim myReaderj As OleDb.OleDbDataReader
+                Dim myActRateReader As OleDb.OleDbDataReader
                 myConnection.Open()
-                Dim myCommandj As New OleDb.OleDbCommand(SQLStringj, myConnection)
-                myCommandj.Parameters.AddWithValue("?", ActivityID & "")
-                myReaderj = myCommandj.ExecuteReader()
-                Do While myReaderj.Read
-                    ActBRa = myReaderj.Item("AC_BillRate")
-                    ActCRa = myReaderj.Item("AC_CostRate")
+                Dim myActRateCommand As New OleDb.OleDbCommand(ActRateSQL, myConnection)
+                myActRateCommand.Parameters.AddWithValue("?", ActivityID & "")
+                myActRateReader = myActRateCommand.ExecuteReader()
+                Do While myActRateReader.Read
+                    BillRate = myActRateReader.Item("AC_BillRate")
+                    CostRate = myActRateReader.Item("AC_CostRate")
 
                 Loop
-                myReaderj.Close()
+                myActRateReader.Close()
                 myConnection.Close()
-                myCommandj = Nothing
+                myActRateCommand = Nothing
 
-            ElseIf FSIDa = "" Then 'There is no match FSID between Employee and Project
+            ElseIf FSID = "" Then 'There is no match FSID between Employee and Project
 
             Else
 
-                Dim StrSQLf As String
+                Dim FeeSQL As String
                 ' Fee schedule rows match this FSID plus the activity, directly or through an
                 ' activity group, and the employee, directly or through an employee group.
-                StrSQLf = "SELECT FeeScheduleDetail.FSID, FeeScheduleDetail.ActivityID, FeeScheduleDetail.FSBillRate, FeeScheduleDetail.FSCostRate, FeeScheduleDetail.FSOTMulti, "
-                StrSQLf += "FeeScheduleDetail.EmployeeID, FeeScheduleDetail.FSDirectMulti, FeeScheduleDetail.EGID, FeeScheduleDetail.AGID, FeeScheduleDetail.FSBRMarkup, FeeScheduleDetail.FSMinHours, "
-                StrSQLf += "ActivityGroupDetail.ActivityID , EmployeeGroupDetail.EmployeeID, "
-                StrSQLf += "Employee.EmpBillRate, Employee.EmpCostRate, Employee.EmpOTCostRate, "
-                StrSQLf += "Employee.EmpOTBillRate, Employee1.EmpBillRate, Employee1.EmpOTCostRate "
-                StrSQLf += "FROM Employee RIGHT JOIN (((FeeScheduleDetail LEFT JOIN ActivityGroupDetail "
-                StrSQLf += "ON FeeScheduleDetail.AGID = ActivityGroupDetail.AGID) LEFT JOIN EmployeeGroupDetail ON "
-                StrSQLf += "FeeScheduleDetail.EGID = EmployeeGroupDetail.EGID) LEFT JOIN Employee As Employee1 ON "
-                StrSQLf += "FeeScheduleDetail.EmployeeID = Employee1.EmployeeID) ON "
-                StrSQLf += "Employee.EmployeeID = EmployeeGroupDetail.EmployeeID "
-                StrSQLf += " WHERE ((FSID = ?) "
-                StrSQLf += " AND ((FeeScheduleDetail.ActivityID = ? OR "
-                StrSQLf += "ActivityGroupDetail.ActivityID = ?) AND "
-                StrSQLf += "(FeeScheduleDetail.EmployeeID = ? OR "
-                StrSQLf += "EmployeeGroupDetail.EmployeeID = ?)))"
+                FeeSQL = "SELECT FeeScheduleDetail.FSID, FeeScheduleDetail.ActivityID, FeeScheduleDetail.FSBillRate, FeeScheduleDetail.FSCostRate, FeeScheduleDetail.FSOTMulti, "
+                FeeSQL += "FeeScheduleDetail.EmployeeID, FeeScheduleDetail.FSDirectMulti, FeeScheduleDetail.EGID, FeeScheduleDetail.AGID, FeeScheduleDetail.FSBRMarkup, FeeScheduleDetail.FSMinHours, "
+                FeeSQL += "ActivityGroupDetail.ActivityID , EmployeeGroupDetail.EmployeeID, "
+                FeeSQL += "Employee.EmpBillRate, Employee.EmpCostRate, Employee.EmpOTCostRate, "
+                FeeSQL += "Employee.EmpOTBillRate, Employee1.EmpBillRate, Employee1.EmpOTCostRate "
+                FeeSQL += "FROM Employee RIGHT JOIN (((FeeScheduleDetail LEFT JOIN ActivityGroupDetail "
+                FeeSQL += "ON FeeScheduleDetail.AGID = ActivityGroupDetail.AGID) LEFT JOIN EmployeeGroupDetail ON "
+                FeeSQL += "FeeScheduleDetail.EGID = EmployeeGroupDetail.EGID) LEFT JOIN Employee As Employee1 ON "
+                FeeSQL += "FeeScheduleDetail.EmployeeID = Employee1.EmployeeID) ON "
+                FeeSQL += "Employee.EmployeeID = EmployeeGroupDetail.EmployeeID "
+                FeeSQL += " WHERE ((FSID = ?) "
+                FeeSQL += " AND ((FeeScheduleDetail.ActivityID = ? OR "
+                FeeSQL += "ActivityGroupDetail.ActivityID = ?) AND "
+                FeeSQL += "(FeeScheduleDetail.EmployeeID = ? OR "
+                FeeSQL += "EmployeeGroupDetail.EmployeeID = ?)))"
 
                 myConnection.Open()
-                Dim myCommandf As New OleDbCommand(StrSQLf, myConnection)
+                Dim myFeeCommand As New OleDbCommand(FeeSQL, myConnection)
                 ' OLE DB binds "?" by position, so the values must follow placeholder order: FSID,
                 ' activity twice, employee twice.
-                myCommandf.Parameters.AddWithValue("?", FSIDa & "")
-                myCommandf.Parameters.AddWithValue("?", ActivityID & "")
-                myCommandf.Parameters.AddWithValue("?", ActivityID & "")
-                myCommandf.Parameters.AddWithValue("?", EmployeeID & "")
-                myCommandf.Parameters.AddWithValue("?", EmployeeID & "")
-                Dim myReaderf As OleDbDataReader = myCommandf.ExecuteReader()
-                Do While myReaderf.Read()
+                myFeeCommand.Parameters.AddWithValue("?", FSID & "")
+                myFeeCommand.Parameters.AddWithValue("?", ActivityID & "")
+                myFeeCommand.Parameters.AddWithValue("?", ActivityID & "")
+                myFeeCommand.Parameters.AddWithValue("?", EmployeeID & "")
+                myFeeCommand.Parameters.AddWithValue("?", EmployeeID & "")
+                Dim myFeeReader As OleDbDataReader = myFeeCommand.ExecuteReader()
+                Do While myFeeReader.Read()
                     ' A blank column leaves that rate as it was, so one fee rate can be set while
                     ' the other stays 0.
-                    If myReaderf("FSBillRate") & "" <> "" Then 'preset according to the following criteria
-                        ActBRa = myReaderf("FSBillRate")
+                    If myFeeReader("FSBillRate") & "" <> "" Then 'preset according to the following criteria
+                        BillRate = myFeeReader("FSBillRate")
                     End If
 
-                    If myReaderf("FSCostRate") & "" <> "" Then 'preset according to the following criteria
-                        ActCRa = myReaderf("FSCostRate")
+                    If myFeeReader("FSCostRate") & "" <> "" Then 'preset according to the following criteria
+                        CostRate = myFeeReader("FSCostRate")
                     End If
                     ' Only the first row returned is used; with no ORDER BY the provider decides
                     ' which row comes first.
                     Exit Do 'Get the one with highest priority
                 Loop
-                myReaderf.Close()
+                myFeeReader.Close()
                 myConnection.Close()
 
             End If
 
             ' Employee rates apply only when both rates are 0; e.g. fee bill 120 with cost 0 keeps
             ' 120 and 0.
-            If ActBRa = 0 And ActCRa = 0 Then 'BQFM00010095 
-                ActBRa = ProjBRa
-                ActCRa = ProjCRa
+            If BillRate = 0 And CostRate = 0 Then 'BQFM00010095 
+                BillRate = EmpBillRate
+                CostRate = EmpCostRate
             End If
 
             Dim SQLstring As String
@@ -225,36 +225,36 @@ Public Class MobileEditCard7
             If Session("gs_DataProvider") = "JET" Then
 
                 ' Flags go into the SQL text; hours, rates and the time are parameters, so parameter
-                ' order is ProjectID, ActivityID, bhrs, TEDesc, SelDate, ActBRa, ActCRa, ProjNamea,
+                ' order is ProjectID, ActivityID, bhrs, TEDesc, SelDate, BillRate, CostRate, ProjectName,
                 ' ahrs, Now, TEID.
                 SQLstring = "UPDATE TimeEntry SET ProjectId = ?,ActivityID = ?, " &
                           " TeHours = ?,TeDescription = ?, " &
-                          " TeDate = ?,TeBill = " & num1 & ", " &
+                          " TeDate = ?,TeBill = " & BillFlag & ", " &
                           " TeBillRate = ?,TeCostRate = ?, " &
-                          " ProjectName = ?,TEXtraWork = " & num3 & ", " &
-                          " TEOT = " & num2 & ",TEPosted= " & Flag2 & " , aHours = ?, " &
+                          " ProjectName = ?,TEXtraWork = " & XTFlag & ", " &
+                          " TEOT = " & OTFlag & ",TEPosted= " & PostFlag & " , aHours = ?, " &
                           " LastUpdated = ?" &
                           " WHERE TEID = ? "
                 'GreatPlains does not require the modifiedby field.
-                myReadera.Close()
+                myEmpProjReader.Close()
 
 
                 myConnection.Close()
                 myConnection.Open()
-                Dim myCommandb As New OleDbCommand(SQLstring, myConnection)
-                myCommandb.Parameters.AddWithValue("?", ProjectID & "")
-                myCommandb.Parameters.AddWithValue("?", ActivityID & "")
-                myCommandb.Parameters.AddWithValue("?", bhrs)
-                myCommandb.Parameters.AddWithValue("?", TEDesc & "")
-                myCommandb.Parameters.AddWithValue("?", SelDate & "")
-                myCommandb.Parameters.AddWithValue("?", ActBRa)
-                myCommandb.Parameters.AddWithValue("?", ActCRa)
-                myCommandb.Parameters.AddWithValue("?", ProjNamea & "")
-                myCommandb.Parameters.AddWithValue("?", ahrs)
-                myCommandb.Parameters.AddWithValue("?", Now)
+                Dim myUpdateCommand As New OleDbCommand(SQLstring, myConnection)
+                myUpdateCommand.Parameters.AddWithValue("?", ProjectID & "")
+                myUpdateCommand.Parameters.AddWithValue("?", ActivityID & "")
+                myUpdateCommand.Parameters.AddWithValue("?", bhrs)
+                myUpdateCommand.Parameters.AddWithValue("?", TEDesc & "")
+                myUpdateCommand.Parameters.AddWithValue("?", SelDate & "")
+                myUpdateCommand.Parameters.AddWithValue("?", BillRate)
+                myUpdateCommand.Parameters.AddWithValue("?", CostRate)
+                myUpdateCommand.Parameters.AddWithValue("?", ProjectName & "")
+                myUpdateCommand.Parameters.AddWithValue("?", ahrs)
+                myUpdateCommand.Parameters.AddWithValue("?", Now)
                 ' New Guid throws if Session("TEID") is not in a Guid format, ending in Catch.
-                myCommandb.Parameters.AddWithValue("?", New Guid(CStr(Session("TEID"))))
-                myCommandb.ExecuteNonQuery()
+                myUpdateCommand.Parameters.AddWithValue("?", New Guid(CStr(Session("TEID"))))
+                myUpdateCommand.ExecuteNonQuery()
 
                 Label1.Text = "Time Entry was updated sucessfully!"
 
@@ -262,31 +262,31 @@ Public Class MobileEditCard7
 
                 SQLstring = "UPDATE TimeEntry SET ProjectId = ?,ActivityID = ?, " &
                           " TeHours = ?,TeDescription = ?, " &
-                          " TeDate = ?,TeBill = " & num1 & ", " &
+                          " TeDate = ?,TeBill = " & BillFlag & ", " &
                           " TeBillRate = ?,TeCostRate = ?, " &
-                          " ProjectName = ?,TEXtraWork = " & num3 & ", " &
-                          " TEOT = " & num2 & ",TEPosted= " & Flag2 & " , aHours = ?, " &
+                          " ProjectName = ?,TEXtraWork = " & XTFlag & ", " &
+                          " TEOT = " & OTFlag & ",TEPosted= " & PostFlag & " , aHours = ?, " &
                           " LastUpdated = ? " &
                           " WHERE TEID = ? "
 
-                myReadera.Close()
+                myEmpProjReader.Close()
 
 
                 myConnection.Close()
                 myConnection.Open()
-                Dim myCommandb As New OleDbCommand(SQLstring, myConnection)
-                myCommandb.Parameters.AddWithValue("?", ProjectID & "")
-                myCommandb.Parameters.AddWithValue("?", ActivityID & "")
-                myCommandb.Parameters.AddWithValue("?", bhrs)
-                myCommandb.Parameters.AddWithValue("?", TEDesc & "")
-                myCommandb.Parameters.AddWithValue("?", SelDate & "")
-                myCommandb.Parameters.AddWithValue("?", ActBRa)
-                myCommandb.Parameters.AddWithValue("?", ActCRa)
-                myCommandb.Parameters.AddWithValue("?", ProjNamea & "")
-                myCommandb.Parameters.AddWithValue("?", ahrs)
-                myCommandb.Parameters.AddWithValue("?", Now)
-                myCommandb.Parameters.AddWithValue("?", "{" & Session("TEID") & "}")
-                myCommandb.ExecuteNonQuery()
+                Dim myUpdateCommand As New OleDbCommand(SQLstring, myConnection)
+                myUpdateCommand.Parameters.AddWithValue("?", ProjectID & "")
+                myUpdateCommand.Parameters.AddWithValue("?", ActivityID & "")
+                myUpdateCommand.Parameters.AddWithValue("?", bhrs)
+                myUpdateCommand.Parameters.AddWithValue("?", TEDesc & "")
+                myUpdateCommand.Parameters.AddWithValue("?", SelDate & "")
+                myUpdateCommand.Parameters.AddWithValue("?", BillRate)
+                myUpdateCommand.Parameters.AddWithValue("?", CostRate)
+                myUpdateCommand.Parameters.AddWithValue("?", ProjectName & "")
+                myUpdateCommand.Parameters.AddWithValue("?", ahrs)
+                myUpdateCommand.Parameters.AddWithValue("?", Now)
+                myUpdateCommand.Parameters.AddWithValue("?", "{" & Session("TEID") & "}")
+                myUpdateCommand.ExecuteNonQuery()
                 Label1.Text = "Time Entry was updated sucessfully!"
             End If
 
