@@ -22,11 +22,9 @@ Partial Public Class MobileDeleteCard0_1
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim Resource As String = Request.QueryString("menu")
-
         ' This runs on every load, so an absent "menu" parameter stores Nothing and overwrites any
         ' earlier value.
-        Session("menu") = Resource
+        Session("menu") = Request.QueryString("menu")
 
     End Sub
 

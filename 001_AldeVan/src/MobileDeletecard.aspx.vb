@@ -78,10 +78,10 @@ Public Class MobileDeletecard
                 Dim gsrvTimeEntry As String = Me.Session("gs_ConnectString")
                 mySQLConnection = New OleDbConnection(gsrvTimeEntry)
                 mySQLConnection.Open()
-                Dim myAdapterx As New OleDbDataAdapter(mySQL, mySQLConnection)
-                myAdapterx.SelectCommand.Parameters.AddWithValue("@EmployeeID", "" & Me.Session("UserID"))
-                myAdapterx.SelectCommand.Parameters.AddWithValue("@TEDate", "" & myDate)
-                myAdapterx.Fill(myDS, "TimeEntry")
+                Dim myAdapter As New OleDbDataAdapter(mySQL, mySQLConnection)
+                myAdapter.SelectCommand.Parameters.AddWithValue("@EmployeeID", "" & Me.Session("UserID"))
+                myAdapter.SelectCommand.Parameters.AddWithValue("@TEDate", "" & myDate)
+                myAdapter.Fill(myDS, "TimeEntry")
             Else
                 mySQL = "SELECT (ProjectID & ' ' & ActivityID & ' ' & TEHours) as MyText" + _
                 ", " + _
@@ -91,10 +91,10 @@ Public Class MobileDeletecard
                 Dim gsrvTimeEntry As String = Me.Session("gs_ConnectString")
                 mySQLConnection = New OleDbConnection(gsrvTimeEntry)
                 mySQLConnection.Open()
-                Dim myAdapterx As New OleDbDataAdapter(mySQL, mySQLConnection)
-                myAdapterx.SelectCommand.Parameters.AddWithValue("@EmployeeID", "" & Me.Session("UserID"))
-                myAdapterx.SelectCommand.Parameters.AddWithValue("@TEDate", CDate(myDate))
-                myAdapterx.Fill(myDS, "TimeEntry")
+                Dim myAdapter As New OleDbDataAdapter(mySQL, mySQLConnection)
+                myAdapter.SelectCommand.Parameters.AddWithValue("@EmployeeID", "" & Me.Session("UserID"))
+                myAdapter.SelectCommand.Parameters.AddWithValue("@TEDate", CDate(myDate))
+                myAdapter.Fill(myDS, "TimeEntry")
             End If
 
             If Not myDS.Tables("TimeEntry") Is Nothing Then
@@ -189,10 +189,7 @@ Public Class MobileDeletecard
     End Sub
 
     Private Sub olstTimeEntry_ItemCommand(ByVal sender As Object, ByVal e As System.Web.UI.MobileControls.ObjectListCommandEventArgs) Handles olstTimeEntry.ItemCommand
-        Dim ItemCommand As String
-        ItemCommand = e.CommandName
-
-        Select Case ItemCommand
+        Select Case e.CommandName
 
             Case "Delete"
                 Me.Session("TEID") = e.ListItem("TEID")

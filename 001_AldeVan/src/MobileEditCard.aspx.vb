@@ -28,8 +28,7 @@ Partial Public Class MobileEditCard
         ' A missing TEDate becomes the default DateTime, but a non-date value throws here because
         ' nothing catches it. The date is shown in the server culture's short form.
         Dim varEDate As DateTime = Session("TEDate")
-        Dim varEDate_New As Object = varEDate.ToShortDateString()
-        Txt_date.Text = varEDate_New
+        Txt_date.Text = varEDate.ToShortDateString()
     End Sub
 
 End Class

@@ -41,11 +41,11 @@ Public Class MobileEditCard2
             cn.Open()
             Dim oCmd1 As New OleDbCommand(sSQL, cn)
             oCmd1.Parameters.AddWithValue("@ProjectID", Request("Proj_Txt"))
-            Dim projectid As String
+            Dim projectName As String
             ' ExecuteScalar returns Nothing when no project row matches, and VB's = treats Nothing
             ' and an empty name alike, so both take the error branch.
-            projectid = CStr(oCmd1.ExecuteScalar)
-            If projectid = Nothing Then
+            projectName = CStr(oCmd1.ExecuteScalar)
+            If projectName = Nothing Then
                 lbl_msg.Text = "Error! Project does not Exist."
                 Link2.Visible = True
                 Label1.Visible = False
@@ -58,12 +58,10 @@ Public Class MobileEditCard2
             cn = Nothing
         End If
         '///////////////
-        Dim sProjectID As String
         ' A typed project ID replaces the stored one; with no typed ID, the value kept under
         ' "sProjectID" becomes the current project.
         If Request("Proj_Txt") <> "" Then
-            sProjectID = Request("Proj_Txt")
-            Session("ProjectID") = sProjectID
+            Session("ProjectID") = Request("Proj_Txt")
         Else
             Session("ProjectID") = Session("sProjectID") ' session passed from teampage
         End If
