@@ -36,7 +36,7 @@ Public Class frm_MobileEdit0
         Dim ds As DataSet
         Dim connectString As String
         Dim sc As OleDb.OleDbCommand
-        Dim scanvar As String
+        Dim strDescription As String
         Dim strselect As String
         Dim z As OleDb.OleDbDataReader
 
@@ -69,10 +69,10 @@ Public Class frm_MobileEdit0
             ' The typed expense ID, else the one already chosen.
             sc.Parameters.AddWithValue("ExpID", "" & If(Request.Item("Exp_Txt") <> "", Request.Item("Exp_Txt"), Session.Item("ExpID")))
 
-            scanvar = sc.ExecuteScalar()
+            strDescription = sc.ExecuteScalar()
 
 
-            If scanvar = Nothing Then
+            If strDescription = Nothing Then
 
                 lbl_msg.Text = "Error! Expense does not Exist."
                 Label2.Visible = False

@@ -36,8 +36,8 @@ Public Class MobileEditCard1_2
         MyConnectionString = Session("gs_ConnectString")
         Dim cn As OleDbConnection = New OleDbConnection(MyConnectionString)
         Dim dst As DataSet = New DataSet
-        Dim xstr As Object
-        xstr = Txt_Find.Text & "%"
+        Dim FindPattern As Object
+        FindPattern = Txt_Find.Text & "%"
         ActiveForm = Form2
         cn.Open()
         Dim sSQL As String
@@ -46,7 +46,7 @@ Public Class MobileEditCard1_2
         sSQL = sSQL & "AND Project.ProjectID LIKE ? "
 
         Dim mycommand As OleDbCommand = New OleDbCommand(sSQL, cn)
-        mycommand.Parameters.AddWithValue("?", xstr)
+        mycommand.Parameters.AddWithValue("?", FindPattern)
         Dim RecordFound As String
         RecordFound = mycommand.ExecuteScalar
         If RecordFound = Nothing Then
@@ -56,7 +56,7 @@ Public Class MobileEditCard1_2
             Link1.Visible = False
             lbl_avail.Text = "Project ID:"
             Dim da As OleDbDataAdapter = New OleDbDataAdapter(sSQL, cn)
-            da.SelectCommand.Parameters.AddWithValue("?", xstr)
+            da.SelectCommand.Parameters.AddWithValue("?", FindPattern)
             da.Fill(dst, "TimeEntry")
             Find_List.DataSource = dst.Tables("TimeEntry").DefaultView
             Find_List.DataTextField = "ProjectID"

@@ -38,7 +38,7 @@ Public Class MobileEditCard2_2
         Dim ds As New DataSet
         Dim Find As Object
         Dim CommandText As Object
-        Dim card As String
+        Dim FoundActivityID As String
         ' The trailing % turns the typed text into a prefix match, so empty input lists every
         ' active activity.
         Find = Txt_Find.Text & "%"
@@ -49,10 +49,10 @@ Public Class MobileEditCard2_2
         Dim cmd As OleDbCommand = New OleDbCommand(CommandText, cn)
         ' OLE DB binds ? placeholders by position, not by name.
         cmd.Parameters.AddWithValue("@Find", Find)
-        card = CStr(cmd.ExecuteScalar())
+        FoundActivityID = CStr(cmd.ExecuteScalar())
         ' VB string comparison treats an empty ID the same as Nothing, which ExecuteScalar returns
         ' when no row matches.
-        If card = Nothing Then
+        If FoundActivityID = Nothing Then
             lbl_avail.Text = "Activity does not Exist."
             cn.Close()
         Else

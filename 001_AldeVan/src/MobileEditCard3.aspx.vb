@@ -30,21 +30,21 @@ Public Class MobileEditCard3
         'and if so check if it exists in the database
         If Me.Request.Item("Act_Txt") <> "" Then
             'Search Activity table for the activity
-            Dim strSqla As String
-            strSqla = "SELECT ActivityDescription FROM Activity WHERE ActivityID = ? "
+            Dim strSql As String
+            strSql = "SELECT ActivityDescription FROM Activity WHERE ActivityID = ? "
             myConnect.Open()
-            Dim myCmda As New OleDbCommand(strSqla, myConnect)
-            myCmda.Parameters.AddWithValue("@ActivityID", Me.Request.Item("Act_Txt"))
+            Dim myCmd As New OleDbCommand(strSql, myConnect)
+            myCmd.Parameters.AddWithValue("@ActivityID", Me.Request.Item("Act_Txt"))
             Dim strActivitySearch As String
 
-            strActivitySearch = myCmda.ExecuteScalar()
+            strActivitySearch = myCmd.ExecuteScalar()
             If strActivitySearch = Nothing Then
                 lbl_msg.Text = "Error! Activity does not Exist."
                 Label1.Visible = False
                 bhrs_Txt.Visible = False
                 Command1.Visible = False
             End If
-            myCmda = Nothing
+            myCmd = Nothing
             myConnect.Close()
             Me.Session("ActivityID") = Me.Request.Item("Act_Txt")
         Else

@@ -27,20 +27,20 @@ Public Class MobileEditCard5
 		Dim gs_Connect As String = Session("gs_ConnectString")
 		Dim dbConnect As OleDb.OleDbConnection = New OleDb.OleDbConnection(gs_Connect)
 		' OLE DB binds ? by position, so the parameter name is ignored and the order must match.
-		Dim iActivityDes As String = "SELECT ActivityDescription FROM Activity WHERE ActivityID = ? "
-		Dim GAdata As OleDbDataReader
+		Dim sActivityDesSql As String = "SELECT ActivityDescription FROM Activity WHERE ActivityID = ? "
+		Dim dbReader As OleDbDataReader
 		dbConnect.Open()
-		Dim dbCmd2 As New OleDbCommand(iActivityDes, dbConnect)
+		Dim dbCmd2 As New OleDbCommand(sActivityDesSql, dbConnect)
 		dbCmd2.Parameters.AddWithValue("?", CStr(Session("ActivityID")))
-		GAdata = dbCmd2.ExecuteReader
+		dbReader = dbCmd2.ExecuteReader
 		' With several matching rows the last description wins; with none the textbox keeps its
 		' text.
-		Do While GAdata.Read
-			TeDes_txt.Text = GAdata("ActivityDescription")
+		Do While dbReader.Read
+			TeDes_txt.Text = dbReader("ActivityDescription")
 		Loop
 
 		dbCmd2 = Nothing
-		GAdata = Nothing
+		dbReader = Nothing
 		dbConnect.Close()
 	End Sub
 

@@ -43,7 +43,7 @@ Public Class MobileInsertCard1_2
         Dim cn As New OleDbConnection(s)
         Dim dst As New DataSet
         ' Typing "AB" becomes "AB%". An empty box matches every active project.
-        Dim tst As Object = Txt_Find.Text & "%"
+        Dim FindPattern As Object = Txt_Find.Text & "%"
 
         ' Set before the query, so the message or the list shows on Form2 in either branch.
         ActiveForm = Form2
@@ -53,7 +53,7 @@ Public Class MobileInsertCard1_2
 
         Dim cmd1 As New OleDbCommand(Chk_Pqry, cn)
         ' Bound by position to the ?. OLE DB does not use the parameter name.
-        cmd1.Parameters.AddWithValue("@ProjectID", tst)
+        cmd1.Parameters.AddWithValue("@ProjectID", FindPattern)
         Dim result As String = cmd1.ExecuteScalar
 
         ' True when no row matched, and also when the first ProjectID found is empty.
@@ -64,7 +64,7 @@ Public Class MobileInsertCard1_2
             Link1.Visible = False
             lbl_avail.Text = "Project ID:"
             objDa = New OleDb.OleDbDataAdapter(Chk_Pqry, cn)
-            objDa.SelectCommand.Parameters.AddWithValue("@ProjectID", tst)
+            objDa.SelectCommand.Parameters.AddWithValue("@ProjectID", FindPattern)
 
             ' This table holds ProjectIDs. Its name only has to match the name read back when
             ' binding the list.

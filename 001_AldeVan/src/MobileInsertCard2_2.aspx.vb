@@ -28,12 +28,12 @@ Public Class MobileInsertCard2_2
         Dim objDataSet As DataSet
         Dim dbPath As String = Session("gs_ConnectString")
         Dim vstrSQL As Object
-        Dim vNum As Object
+        Dim vFindPattern As Object
 
         objConnection = New OleDbConnection(dbPath)
         objDataSet = New DataSet()
         ' Prefix match: "AB" becomes "AB%", so every active ID starting with AB matches.
-        vNum = Txt_Find.Text & "%"
+        vFindPattern = Txt_Find.Text & "%"
 
         ' Form2 shows either the list or the not-found message.
         ActiveForm = Form2
@@ -42,7 +42,7 @@ Public Class MobileInsertCard2_2
 
         objCommand = New OleDbCommand(vstrSQL, objConnection)
         ' OleDb binds parameters to ? by position, so the name plays no part in matching.
-        objCommand.Parameters.AddWithValue("@ActivityID", vNum)
+        objCommand.Parameters.AddWithValue("@ActivityID", vFindPattern)
         ' ExecuteScalar returns the first ID or Nothing when no row matches, so it only tests
         ' existence.
         Dim exist As String = objCommand.ExecuteScalar()
@@ -55,7 +55,7 @@ Public Class MobileInsertCard2_2
             lbl_avail.Text = "Activity ID:"
             objDataAdapter = New OleDbDataAdapter(vstrSQL, objConnection)
             ' The adapter builds its own command, so the parameter has to be added again.
-            objDataAdapter.SelectCommand.Parameters.AddWithValue("@ActivityID", vNum)
+            objDataAdapter.SelectCommand.Parameters.AddWithValue("@ActivityID", vFindPattern)
             objDataAdapter.Fill(objDataSet, "TimeEntry")
 
             Find_List.DataSource = objDataSet.Tables("TimeEntry").DefaultView
