@@ -18,9 +18,7 @@ Partial Public Class frm_MobileInsertSucc
     Function GUID() As String 'Function to generate "GUID" 
         Dim Id As System.Guid
         Id = System.Guid.NewGuid()
-        Dim Tmp As String
-        Tmp = Id.ToString
-        Return Tmp
+        Return Id.ToString
     End Function
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strConnString As String = CStr(Session("gs_ConnectString"))
@@ -32,10 +30,10 @@ Partial Public Class frm_MobileInsertSucc
         Dim strProjectID As String
         Dim strExpenseID As String
         Dim strELDescription As String
-        Dim intELUnit As Double
+        Dim dblELUnit As Double
         Dim dblCost As Double
         Dim dblChgAmt As Double
-        Dim dblUnitCost As Double
+        Dim dblBaseCost As Double
         Dim dblMU As Double
         Dim dblTax1 As Double
         Dim dblTax2 As Double
@@ -54,10 +52,10 @@ Partial Public Class frm_MobileInsertSucc
         strProjectID = CStr(Session("Prj_val"))
         strExpenseID = CStr(Session("Exp_val"))
         strELDescription = CStr(Session("ELDescription"))
-        intELUnit = CDbl(Session("ELUnit"))
+        dblELUnit = CDbl(Session("ELUnit"))
         dblCost = CDbl(Session("cost"))
         ' This is the total base cost, cost times units, not a per-unit figure.
-        dblUnitCost = CDbl(dblCost * intELUnit)
+        dblBaseCost = dblCost * dblELUnit
         dblMU = CDbl(Session("Mu"))
         If Session("tax1") <> "" AndAlso Session("tax1") <> 0 Then
             ' Converts a percentage to a fraction, so 8 becomes 0.08.
@@ -100,7 +98,7 @@ Partial Public Class frm_MobileInsertSucc
             ' Taxes are applied to the markup portion only, not to the base cost. Example: cost 10
             ' and 3 units give 30; markup 20 adds 6; taxes 5 and 5 make 6 x 1.10 = 6.6; the charge
             ' is 36.6.
-            dblChgAmt = dblUnitCost + ((dblUnitCost * (dblMU / 100)) * (1 + (dblTax1 + dblTax2 + dblTax3)))
+            dblChgAmt = dblBaseCost + ((dblBaseCost * (dblMU / 100)) * (1 + (dblTax1 + dblTax2 + dblTax3)))
         Else
             dblChgAmt = 0
         End If
@@ -140,7 +138,7 @@ Partial Public Class frm_MobileInsertSucc
             objCommand.Parameters.AddWithValue("@ELMarkup", dblMU)
             objCommand.Parameters.AddWithValue("@ELChgAmt", CDec(dblChgAmt))
             objCommand.Parameters.AddWithValue("@ELDate", strELDate & "")
-            objCommand.Parameters.AddWithValue("@ELUnits", intELUnit)
+            objCommand.Parameters.AddWithValue("@ELUnits", dblELUnit)
             objCommand.Parameters.AddWithValue("@LastUpdated", Now())
             objCommand.ExecuteNonQuery()
             Label1.Text = "Expenses Entered Successfully!."

@@ -26,19 +26,19 @@ Public Class MobileInsertCard4
     ''' stored is not replaced here.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim valid As Boolean = False
+        Dim hasComma As Boolean = False
         Dim Hrs As Object = Trim(Request("bhrs"))
         Dim length As Integer = Len(Hrs)
         Dim records(length) As String
         Dim no As Integer
 
-        ' valid turns True when any character is a comma, which rejects the entry; "1,5" has its
+        ' hasComma turns True when any character is a comma, which rejects the entry; "1,5" has its
         ' comma at index 1.
         If length > 1 Then 'could contain , so we check all digits for ,
             For no = 0 To length - 1
                 records(no) = Hrs.Substring(no, 1)
                 If records(no) = "," Then
-                    valid = True
+                    hasComma = True
                     Exit For
                 End If
             Next
@@ -51,7 +51,7 @@ Public Class MobileInsertCard4
                 Label2.Visible = False
                 ahrs.Visible = False
                 Command1.Visible = False
-            ElseIf Hrs = "" Or valid = True Or Hrs < 0 Then
+            ElseIf Hrs = "" Or hasComma = True Or Hrs < 0 Then
                 lbl_msg.Text = "Error! Enter a Valid Number."
                 Label1.Visible = False
                 Label2.Visible = False

@@ -26,19 +26,19 @@ Public Class frm_MobileInsert5
     ''' toward length and are stored as entered.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim valid As Boolean = False
+        Dim hasComma As Boolean = False
         Dim no As Integer
         Dim cost As Object = Me.Request("cost")
 
         Dim length As Integer = Len(cost)
         Dim records(length) As String
 
-        ' valid turns True on any comma, rejecting the entry; "2,50" has its comma at index 1.
+        ' hasComma turns True on any comma, rejecting the entry; "2,50" has its comma at index 1.
         If length > 1 Then 'could contain , so we check all digits for ,
             For no = 0 To length - 1
                 records(no) = cost.Substring(no, 1)
                 If records(no) = "," Then
-                    valid = True
+                    hasComma = True
                     Exit For
                 End If
             Next
@@ -52,7 +52,7 @@ Public Class frm_MobileInsert5
                 Label2.Visible = False
                 Mu.Visible = False
                 Command1.Visible = False
-            ElseIf cost = "" Or valid = True Or cost < 0 Then
+            ElseIf cost = "" Or hasComma = True Or cost < 0 Then
                 lbl_msg.Text = "Error! Enter a Valid Number."
                 Label1.Visible = False
                 Label2.Visible = False

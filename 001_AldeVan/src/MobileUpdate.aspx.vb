@@ -32,9 +32,9 @@ Public Class frm_MobileUpdate
         Dim strProjectID As String = Me.Session("ProjectID")
         Dim strExpID As String = Me.Session("ExpID")
         Dim strELDes As String = Me.Session("ELDescription")
-        Dim strELUnits As Double = Me.Session("ELUnits")
+        Dim dblELUnits As Double = Me.Session("ELUnits")
         Dim dblELCost As Double = Me.Session("ELCost")
-        Dim AmountOriginal As Double = dblELCost * strELUnits
+        Dim AmountOriginal As Double = dblELCost * dblELUnits
 
         Dim dblELMu As Double = Me.Session("ELMarkUp")
 
@@ -59,29 +59,29 @@ Public Class frm_MobileUpdate
             dblTax3 = 0
         End If
 
-        Dim strELBill As Integer
+        Dim intELBill As Integer
         If Not Me.Session("ELBillable") Is Nothing Then
-            strELBill = Me.Session("ELBillable")
+            intELBill = Me.Session("ELBillable")
         Else
-            strELBill = -1
+            intELBill = -1
         End If
 
-        Dim strsReimbursable As Integer
+        Dim intReimbursable As Integer
         If Me.Session("Reimbursable") <> "" Then
-            strsReimbursable = Me.Session("Reimbursable")
+            intReimbursable = Me.Session("Reimbursable")
         Else
-            strsReimbursable = 0
+            intReimbursable = 0
         End If
 
-        Dim strELPosted As Integer
+        Dim intELPosted As Integer
         If Not Me.Session("ELPosted") Is Nothing Then
-            strELPosted = Me.Session("ELPosted")
+            intELPosted = Me.Session("ELPosted")
         Else
-            strELPosted = 0
+            intELPosted = 0
         End If
 
         Dim dblFinalAmount As Double
-        If strELBill = -1 Then
+        If intELBill = -1 Then
             dblFinalAmount = AmountOriginal + (AmountOriginal * (dblELMu / 100) * (1 + (dblTax1 + dblTax2 + dblTax3)))
 
         Else
@@ -100,11 +100,11 @@ Public Class frm_MobileUpdate
                 " ELDescription = ?," & _
                 "ELCost = ?, " & _
                 " ELUnits = ?," & _
-                "ELBillable = " & strELBill & ", " & _
+                "ELBillable = " & intELBill & ", " & _
                 "ELMarkUp = ?, " & _
                 " ELChgAmt = ?," & _
                 "ELDate = ?, " & _
-                " ELPosted= " & strELPosted & " , Reimbursable = " & strsReimbursable & ", " & _
+                " ELPosted= " & intELPosted & " , Reimbursable = " & intReimbursable & ", " & _
                 " LastUpdated = ? " & _
                 " WHERE ELID = '{" & strELIDValue & "}' "
             Else
@@ -113,11 +113,11 @@ Public Class frm_MobileUpdate
                 " ELDescription = ?," & _
                 "ELCost = ?, " & _
                 " ELUnits = ?," & _
-                "ELBillable = " & strELBill & ", " & _
+                "ELBillable = " & intELBill & ", " & _
                 "ELMarkUp = ?, " & _
                 " ELChgAmt = ?," & _
                 "ELDate = ?, " & _
-                " ELPosted= " & strELPosted & " , Reimbursable = " & strsReimbursable & ", " & _
+                " ELPosted= " & intELPosted & " , Reimbursable = " & intReimbursable & ", " & _
                 " LastUpdated = ?" & _
                 " WHERE ELID = {" & strELIDValue & "} "
             End If
@@ -129,7 +129,7 @@ Public Class frm_MobileUpdate
             myCmd.Parameters.AddWithValue("@ExpID", If(strExpID, ""))
             myCmd.Parameters.AddWithValue("@ELDescription", If(strELDes, ""))
             myCmd.Parameters.AddWithValue("@ELCost", dblELCost)
-            myCmd.Parameters.AddWithValue("@ELUnits", strELUnits)
+            myCmd.Parameters.AddWithValue("@ELUnits", dblELUnits)
             myCmd.Parameters.AddWithValue("@ELMarkUp", dblELMu)
             myCmd.Parameters.AddWithValue("@ELChgAmt", CDec(dblFinalAmount))
             myCmd.Parameters.AddWithValue("@ELDate", If(strELDate, ""))

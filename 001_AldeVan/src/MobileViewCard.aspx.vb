@@ -41,7 +41,7 @@ Partial Public Class MobileViewCard
     Private Sub frm_view1_Activate(ByVal sender As Object, ByVal args As System.EventArgs) Handles frm_view1.Activate
 
         ' set variables for objectlist output
-        Dim objfld_empid, objfld_projid, objfld_projname, objfld_taskid, _
+        Dim objfld_tedesc, objfld_projid, objfld_projname, objfld_taskid, _
                objfld_tehours, objfld_tedate As New ObjectListField
 
         ' Expects the session to already hold gs_ConnectString and UserID; this page does not set
@@ -96,10 +96,8 @@ Partial Public Class MobileViewCard
 
             objfld_taskid.Title = "Activity ID "
 
-            ' Despite the variable name, this field shows the description column, not an employee
-            ' ID.
-            objfld_empid.DataField = "TEDescription"
-            objfld_empid.Title = "Description "
+            objfld_tedesc.DataField = "TEDescription"
+            objfld_tedesc.Title = "Description "
 
             objfld_tehours.DataField = "TEHours"
             objfld_tehours.Title = "Hours"
@@ -115,7 +113,7 @@ Partial Public Class MobileViewCard
             olstTimeEntry.Fields.Add(objfld_projid)
             olstTimeEntry.Fields.Add(objfld_projname)
             olstTimeEntry.Fields.Add(objfld_taskid)
-            olstTimeEntry.Fields.Add(objfld_empid)
+            olstTimeEntry.Fields.Add(objfld_tedesc)
             olstTimeEntry.Fields.Add(objfld_tehours)
             olstTimeEntry.Fields.Add(objfld_tedate)
 
