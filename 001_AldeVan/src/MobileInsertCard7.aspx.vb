@@ -214,7 +214,7 @@ done:
             End If
             ' Hours, rates and LastUpdated are parameters, so the server's culture does not change them.
             If Session("gs_DataProvider") = "JET" Then
-                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & CStr(strGUID) & "',?,  ?,?,   ?,?,? ,  " & CStr(TEBillable) & ",?,?, ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", ? ," & CStr(isSub) & ",?) "
+                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & strGUID & "',?,  ?,?,   ?,?,? ,  " & CStr(TEBillable) & ",?,?, ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", ? ," & CStr(isSub) & ",?) "
 
                 rsEmployeeProject.Close()
                 Conn.Close()
@@ -238,7 +238,7 @@ done:
                 lbl_insert.Text = "Time Entry Entered Successfully!!"
             Else
                 ' Else means MS SQL
-                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & CStr(strGUID) & "',?,  ?,?,   ?,?,? ,  " & CStr(TEBillable) & ",?,?, ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", ?," & CStr(isSub) & ",?) "
+                tempSQlString = "INSERT INTO TimeEntry(TEID,EmployeeId,ProjectId,ActivityId,TeHours, TeDescription,TeDate,TeBill,TeBillRate,TeCostRate,ProjectName, TEXtraWork, TEOT,TEPosted,aHours,IsSub,LastUpdated) VALUES('" & strGUID & "',?,  ?,?,   ?,?,? ,  " & CStr(TEBillable) & ",?,?, ? ," & CStr(TEXT) & "," & CStr(TEOT) & "," & CStr(TEAPP) & ", ?," & CStr(isSub) & ",?) "
 
                 rsEmployeeProject.Close()
                 Conn.Close()

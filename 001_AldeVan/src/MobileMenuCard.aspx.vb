@@ -81,7 +81,7 @@ Public Class MobileMenuCard
             If (ArraySettings.Length() < 9) Then
                 strAccess = CType(0, String)
             Else
-                strAccess = CType(ArraySettings(8), String)
+                strAccess = ArraySettings(8)
             End If
 
             If strAccess = 0 Then

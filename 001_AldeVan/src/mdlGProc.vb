@@ -3,7 +3,6 @@ Module mdlGProc
 
     Public Function gf_ExecuteQueryScalar(ByVal pString As String, ByVal pls_Connection As OleDb.OleDbConnection) As String
         Dim lo_Command As OleDb.OleDbCommand
-        Dim lvar_temp As Object
         gf_ExecuteQueryScalar = ""
 
         If pString.Trim = "" Then Exit Function
@@ -17,8 +16,7 @@ Module mdlGProc
             .CommandText = pString
         End With
 
-        lvar_temp = lo_Command.ExecuteScalar
-        gf_ExecuteQueryScalar = lvar_temp.ToString
+        gf_ExecuteQueryScalar = lo_Command.ExecuteScalar.ToString
 
         lo_Command = Nothing
 
