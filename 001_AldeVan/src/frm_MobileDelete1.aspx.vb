@@ -28,37 +28,37 @@ Partial Public Class frm_MobileDelete1
     ''' Only exact matches on ExpID or description for the signed-in user are listed.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The numbers in these names do not follow display order; the order of Fields.Add below
+        ' The order of these declarations is not the display order; the order of Fields.Add below
         ' decides it.
-        Dim oListVY1 As New ObjectListField()
-        Dim oListVY2 As New ObjectListField()
-        Dim oListVY3 As New ObjectListField()
-        Dim oListVY4 As New ObjectListField()
-        Dim oListVY5 As New ObjectListField()
-        Dim oListVY6 As New ObjectListField()
-        Dim oListVY7 As New ObjectListField()
-        Dim oListVY8 As New ObjectListField()
-        Dim oListVY9 As New ObjectListField()
-        Dim oListVY10 As New ObjectListField()
-        Dim oListVY11 As New ObjectListField()
-        Dim oListVY12 As New ObjectListField()
-        Dim oListVY13 As New ObjectListField()
+        Dim oListELID As New ObjectListField()
+        Dim oListProjectID As New ObjectListField()
+        Dim oListELMarkUp As New ObjectListField()
+        Dim oListExpID As New ObjectListField()
+        Dim oListELDescription As New ObjectListField()
+        Dim oListELPaid As New ObjectListField()
+        Dim oListELUnits As New ObjectListField()
+        Dim oListELCost As New ObjectListField()
+        Dim oListELChgAmt As New ObjectListField()
+        Dim oListELDate As New ObjectListField()
+        Dim oListELPosted As New ObjectListField()
+        Dim oListELBillable As New ObjectListField()
+        Dim oListSummary As New ObjectListField()
         Dim cn As OleDbConnection = Nothing
         Try
-            Dim text1 As String = Request("Exp_text")
-            If text1 = "" Then
+            Dim searchText As String = Request("Exp_text")
+            If searchText = "" Then
                 Label1.Text = " Error!Please enter ExpenseID Or Expense Name."
                 Link1.Visible = True
                 Exit Sub
             End If
-            Dim myText As String = ""
+            Dim mySQL As String = ""
             ' SQL Server needs CAST and + to build the summary text, while the other provider
             ' joins with &. Both queries must return the same columns.
             If Session.Item("gs_DataProvider") = "SQL" Then
-                myText = "SELECT (cast(ELDate as varchar) + ' ' + ProjectID + ' ' + ExpID + ' ' + Cast(ELChgAmt as varchar)) as MyText,ProjectID,ELID,ExpID,ELDescription,ELCost,ELMarkUp,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,ELPaid FROM ExpenseLog WHERE EmployeeID = ? AND " & _
+                mySQL = "SELECT (cast(ELDate as varchar) + ' ' + ProjectID + ' ' + ExpID + ' ' + Cast(ELChgAmt as varchar)) as MyText,ProjectID,ELID,ExpID,ELDescription,ELCost,ELMarkUp,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,ELPaid FROM ExpenseLog WHERE EmployeeID = ? AND " & _
                           "(ExpID = ? OR ELDescription = ? )"
             Else
-                myText = "SELECT (ELDate & ' ' & ProjectID & ' ' & ExpID & ' ' & ELChgAmt) as MyText,ProjectID,ELID,ExpID,ELDescription,ELCost,ELMarkUp,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,ELPaid FROM ExpenseLog WHERE EmployeeID = ? AND " & _
+                mySQL = "SELECT (ELDate & ' ' & ProjectID & ' ' & ExpID & ' ' & ELChgAmt) as MyText,ProjectID,ELID,ExpID,ELDescription,ELCost,ELMarkUp,ELBillable,ELChgAmt,ELDate,ELUnits,ELPosted,ELPaid FROM ExpenseLog WHERE EmployeeID = ? AND " & _
                            "(ExpID = ? OR ELDescription = ? )"
 
             End If
@@ -66,15 +66,15 @@ Partial Public Class frm_MobileDelete1
             cn = New OleDbConnection(gs_connectstring)
             Dim ds As New DataSet
             cn.Open()
-            Dim myCmd As New OleDbCommand(myText, cn)
+            Dim myCmd As New OleDbCommand(mySQL, cn)
             ' OLE DB binds ? markers by position and ignores these names, so the order must stay
             ' employee, ExpID, description.
             myCmd.Parameters.AddWithValue("@EmployeeID", Session.Item("UserID") & "")
-            myCmd.Parameters.AddWithValue("@ExpID", text1)
-            myCmd.Parameters.AddWithValue("@ELDescription", text1)
+            myCmd.Parameters.AddWithValue("@ExpID", searchText)
+            myCmd.Parameters.AddWithValue("@ELDescription", searchText)
             ' Only tests whether a first row exists; the value is that row's summary text.
-            Dim obj As String = CStr(myCmd.ExecuteScalar)
-            If obj = vbNullString Then
+            Dim firstSummary As String = CStr(myCmd.ExecuteScalar)
+            If firstSummary = vbNullString Then
                 Label1.Text = " No Record Found."
                 Link1.Visible = True
                 cn.Close()
@@ -86,57 +86,57 @@ Partial Public Class frm_MobileDelete1
             Dim adp As New OleDbDataAdapter(myCmd)
             adp.Fill(ds, "ExpenseLog")
             cn.Close()
-            oListVY13.DataField = "MyText"
-            oListVY13.Title = "Summary"
-            oListVY2.DataField = "ProjectID"
-            oListVY2.Title = " Project ID "
-            oListVY4.DataField = "ExpID"
-            oListVY4.Title = " Expense ID "
-            oListVY5.DataField = "ELDescription"
-            oListVY5.Title = " Expense Name "
-            oListVY8.DataField = "ELCost"
-            oListVY8.Title = " Cost "
-            oListVY10.DataField = "ELDate"
-            oListVY10.Title = " Date "
-            oListVY1.DataField = "ELID"
-            oListVY1.Title = " ELID "
-            oListVY7.DataField = "ELUnits"
-            oListVY7.Title = " Units "
-            oListVY9.DataField = "ELChgAmt"
-            oListVY9.Title = " Charge Amount "
-            oListVY12.DataField = "ELBillable"
-            oListVY12.Title = " Billable "
+            oListSummary.DataField = "MyText"
+            oListSummary.Title = "Summary"
+            oListProjectID.DataField = "ProjectID"
+            oListProjectID.Title = " Project ID "
+            oListExpID.DataField = "ExpID"
+            oListExpID.Title = " Expense ID "
+            oListELDescription.DataField = "ELDescription"
+            oListELDescription.Title = " Expense Name "
+            oListELCost.DataField = "ELCost"
+            oListELCost.Title = " Cost "
+            oListELDate.DataField = "ELDate"
+            oListELDate.Title = " Date "
+            oListELID.DataField = "ELID"
+            oListELID.Title = " ELID "
+            oListELUnits.DataField = "ELUnits"
+            oListELUnits.Title = " Units "
+            oListELChgAmt.DataField = "ELChgAmt"
+            oListELChgAmt.Title = " Charge Amount "
+            oListELBillable.DataField = "ELBillable"
+            oListELBillable.Title = " Billable "
             ' The Edit handler reads this field's text back and treats only "Yes" as set, so this
             ' format and that check must agree.
-            oListVY12.DataFormatString = "{0:'Yes';'Yes';No'}"
-            oListVY3.DataField = "ELMarkUp"
-            oListVY3.Title = " MarkUp "
-            oListVY11.DataField = "ELPosted"
-            oListVY11.Title = " Post "
-            oListVY11.DataFormatString = "{0:'Yes';'Yes';No'}"
-            oListVY6.DataField = "ELPaid"
-            oListVY6.Title = " Paid "
-            oListVY6.DataFormatString = "{0:'Yes';'Yes';No'}"
+            oListELBillable.DataFormatString = "{0:'Yes';'Yes';No'}"
+            oListELMarkUp.DataField = "ELMarkUp"
+            oListELMarkUp.Title = " MarkUp "
+            oListELPosted.DataField = "ELPosted"
+            oListELPosted.Title = " Post "
+            oListELPosted.DataFormatString = "{0:'Yes';'Yes';No'}"
+            oListELPaid.DataField = "ELPaid"
+            oListELPaid.Title = " Paid "
+            oListELPaid.DataFormatString = "{0:'Yes';'Yes';No'}"
             ' Only the added fields show, in the order added. Summary goes first because
             ' ObjectList uses the first field as the item label when LabelField is not set.
             OlstExpenseEntry.AutoGenerateFields = False
             OlstExpenseEntry.DataSource = ds.Tables!ExpenseLog.DefaultView
-            OlstExpenseEntry.Fields.Add(oListVY13)
-            OlstExpenseEntry.Fields.Add(oListVY5)
-            OlstExpenseEntry.Fields.Add(oListVY4)
-            OlstExpenseEntry.Fields.Add(oListVY10)
-            OlstExpenseEntry.Fields.Add(oListVY2)
-            OlstExpenseEntry.Fields.Add(oListVY8)
-            OlstExpenseEntry.Fields.Add(oListVY7)
-            OlstExpenseEntry.Fields.Add(oListVY9)
-            OlstExpenseEntry.Fields.Add(oListVY3)
-            OlstExpenseEntry.Fields.Add(oListVY1)
+            OlstExpenseEntry.Fields.Add(oListSummary)
+            OlstExpenseEntry.Fields.Add(oListELDescription)
+            OlstExpenseEntry.Fields.Add(oListExpID)
+            OlstExpenseEntry.Fields.Add(oListELDate)
+            OlstExpenseEntry.Fields.Add(oListProjectID)
+            OlstExpenseEntry.Fields.Add(oListELCost)
+            OlstExpenseEntry.Fields.Add(oListELUnits)
+            OlstExpenseEntry.Fields.Add(oListELChgAmt)
+            OlstExpenseEntry.Fields.Add(oListELMarkUp)
+            OlstExpenseEntry.Fields.Add(oListELID)
             ' The field is hidden but still bound, so ItemCommand can read ELID from the selected
             ' item.
-            oListVY1.Visible = False
-            OlstExpenseEntry.Fields.Add(oListVY12)
-            OlstExpenseEntry.Fields.Add(oListVY11)
-            OlstExpenseEntry.Fields.Add(oListVY6)
+            oListELID.Visible = False
+            OlstExpenseEntry.Fields.Add(oListELBillable)
+            OlstExpenseEntry.Fields.Add(oListELPosted)
+            OlstExpenseEntry.Fields.Add(oListELPaid)
             OlstExpenseEntry.DataBind()
         Catch ex As Exception
             Label1.Text = ex.Message
@@ -156,8 +156,7 @@ Partial Public Class frm_MobileDelete1
     ''' Command names must be exactly "Delete" or "Edit"; any other command does nothing.
     ''' </summary>
     Private Sub OlstExpenseEntry_ItemCommand(ByVal sender As Object, ByVal e As System.Web.UI.MobileControls.ObjectListCommandEventArgs) Handles OlstExpenseEntry.ItemCommand
-        Dim ocommand As String = e.CommandName
-        Select Case ocommand
+        Select Case e.CommandName
             Case "Delete"
                 Session.Item("ELID") = e.ListItem("ELID")
                 Dim sql As String = "DELETE FROM ExpenseLog WHERE ELID = ? "
