@@ -175,14 +175,13 @@ Public Class frm_MobileView
 
     Private Sub frm_view1_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles frm_view1.Activate
 
-        Dim ofldTrialbal As New ObjectListField()
-        Dim ofldPrDes As New ObjectListField()
-        Dim ofldCOGSose As New ObjectListField()
-        Dim ofldCOGSvar As New ObjectListField()
-        Dim obj_ConsCOa As New ObjectListField()
-        Dim obj_ClosedTB As New ObjectListField()
+        Dim ofldELDescription As New ObjectListField()
+        Dim ofldELCost As New ObjectListField()
+        Dim ofldELChgAmt As New ObjectListField()
+        Dim ofldELDate As New ObjectListField()
+        Dim obj_ELUnits As New ObjectListField()
         Dim obj_ProjectId As New ObjectListField()
-        Dim obj_Classid As New ObjectListField()
+        Dim obj_ExpId As New ObjectListField()
 
         Dim gs_ConnectString As String
 
@@ -202,13 +201,13 @@ Public Class frm_MobileView
         ' Appending "" turns a missing session value into an empty string, so the parameter is
         ' never Nothing.
         MobCommand.Parameters.AddWithValue("@comm", Session("comm") & "")
-        Dim accName As String
+        Dim firstProjectID As String
         ' ExecuteScalar returns the first column of the first row (ProjectID), or Nothing when no
         ' row matches, so it serves as an existence check before the full fill.
-        accName = MobCommand.ExecuteScalar
+        firstProjectID = MobCommand.ExecuteScalar
         ' VB's = treats Nothing and "" as equal, so a first row with an empty ProjectID also takes
         ' this branch and shows the no-match message.
-        If accName = vbNullString Then
+        If firstProjectID = vbNullString Then
             Me.Label2.Text = " No Expense Found."
             Me.Link2.Visible = True
             MobConnection.Close()
@@ -227,18 +226,18 @@ Public Class frm_MobileView
         '******   The separate column
         obj_ProjectId.DataField = "ProjectID"
         obj_ProjectId.Title = "Project ID "
-        obj_Classid.DataField = "ExpID"
-        obj_Classid.Title = "Expense ID "
-        ofldTrialbal.DataField = "ELDescription"
-        ofldTrialbal.Title = "Expense Description "
-        ofldPrDes.DataField = "ELCost"
-        ofldPrDes.Title = " Cost "
-        obj_ConsCOa.DataField = "ELUnits"
-        obj_ConsCOa.Title = " Units "
-        ofldCOGSose.DataField = "ELChgAmt"
-        ofldCOGSose.Title = "Change Amount"
-        ofldCOGSvar.DataField = "ELDate"
-        ofldCOGSvar.Title = "Date"
+        obj_ExpId.DataField = "ExpID"
+        obj_ExpId.Title = "Expense ID "
+        ofldELDescription.DataField = "ELDescription"
+        ofldELDescription.Title = "Expense Description "
+        ofldELCost.DataField = "ELCost"
+        ofldELCost.Title = " Cost "
+        obj_ELUnits.DataField = "ELUnits"
+        obj_ELUnits.Title = " Units "
+        ofldELChgAmt.DataField = "ELChgAmt"
+        ofldELChgAmt.Title = "Change Amount"
+        ofldELDate.DataField = "ELDate"
+        ofldELDate.Title = "Date"
 
         '********** Read Normal Field
 
@@ -247,13 +246,13 @@ Public Class frm_MobileView
         olstTimeEntry.DataSource = ds.Tables("ExpenseLog").DefaultView
 
         ' Fields appear in the order they are added, so the description comes first.
-        olstTimeEntry.Fields.Add(ofldTrialbal)
+        olstTimeEntry.Fields.Add(ofldELDescription)
         olstTimeEntry.Fields.Add(obj_ProjectId)
-        olstTimeEntry.Fields.Add(obj_Classid)
-        olstTimeEntry.Fields.Add(ofldPrDes)
-        olstTimeEntry.Fields.Add(obj_ConsCOa)
-        olstTimeEntry.Fields.Add(ofldCOGSose)
-        olstTimeEntry.Fields.Add(ofldCOGSvar)
+        olstTimeEntry.Fields.Add(obj_ExpId)
+        olstTimeEntry.Fields.Add(ofldELCost)
+        olstTimeEntry.Fields.Add(obj_ELUnits)
+        olstTimeEntry.Fields.Add(ofldELChgAmt)
+        olstTimeEntry.Fields.Add(ofldELDate)
 
         ' Each item in the list is labelled with its description, and the other fields appear when
         ' an item is opened.
