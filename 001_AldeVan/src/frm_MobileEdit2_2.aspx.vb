@@ -20,10 +20,10 @@ Public Class frm_MobileEdit2_2
 
     Private Sub Command1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command1.Click
 
-        Dim Ques As Object
+        Dim varTxt_Find As Object
         ' The trailing % makes LIKE a prefix match. Blank input matches every active ID, and % or
         ' _ typed by the user also act as wildcards.
-        Ques = Txt_Find.Text + "%"
+        varTxt_Find = Txt_Find.Text + "%"
 
         Me.ActiveForm = Form2
 
@@ -41,13 +41,13 @@ Public Class frm_MobileEdit2_2
 
         Dim cmd As OleDbCommand = New OleDbCommand(sqlstring, objconnection)
         ' OLE DB binds ? placeholders by position, so the name given here is not used.
-        cmd.Parameters.AddWithValue("?", Ques)
-        Dim Defaultval As String
+        cmd.Parameters.AddWithValue("?", varTxt_Find)
+        Dim IDFound As String
         ' Only the first matching ID is read, as an existence check. No match gives an empty
         ' value.
-        Defaultval = CStr(cmd.ExecuteScalar())
+        IDFound = CStr(cmd.ExecuteScalar())
 
-        If Defaultval = Nothing Then
+        If IDFound = Nothing Then
             lbl_avail.Text = "ExpenseID does not Exist."
             objconnection.Close()
         Else

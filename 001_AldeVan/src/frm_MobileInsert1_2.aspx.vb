@@ -53,7 +53,7 @@ Public Class frm_MobileInsert1_2
         Dim dst As New DataSet
         ' This is a prefix match: typing "AB" searches "AB%", so AB100 and AB7 both match. An
         ' empty box becomes "%" and lists every active project.
-        Dim tst As Object = Txt_Find.Text & "%"
+        Dim varTxt_Find As Object = Txt_Find.Text & "%"
 
         ' Switched before the query, so both the not-found message and the list show on Form2.
         ActiveForm = Form2
@@ -64,7 +64,7 @@ Public Class frm_MobileInsert1_2
         Dim cmd1 As New OleDbCommand(Chk_Pqry, cn)
         ' OLE DB binds parameters by position to the ?, so the name is ignored. The order of added
         ' parameters must follow the placeholders.
-        cmd1.Parameters.AddWithValue("@ProjectID", tst)
+        cmd1.Parameters.AddWithValue("@ProjectID", varTxt_Find)
         Dim result As String = cmd1.ExecuteScalar
 
         ' Only the first row is read, to tell whether any match exists. Comparing a String to
@@ -78,11 +78,11 @@ Public Class frm_MobileInsert1_2
             objDa = New OleDb.OleDbDataAdapter(Chk_Pqry, cn)
             ' The adapter builds its own command from the query text, so the parameter has to be
             ' added again.
-            objDa.SelectCommand.Parameters.AddWithValue("@ProjectID", tst)
+            objDa.SelectCommand.Parameters.AddWithValue("@ProjectID", varTxt_Find)
 
             objDa.Fill(dst, "Project")
 
-            Find_List.DataSource = DST.Tables("Project").DefaultView
+            Find_List.DataSource = dst.Tables("Project").DefaultView
             Find_List.DataTextField = "ProjectID"
             Find_List.DataValueField = "ProjectID"
 

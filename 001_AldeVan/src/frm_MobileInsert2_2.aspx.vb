@@ -31,13 +31,13 @@ Public Class frm_MobileInsert2_2
         Dim SQLstr As String
         Dim objCMD As OleDbCommand
         Dim objCnX As New OleDbConnection(sConnectString)
-        Dim i_val As Object
+        Dim varTxt_Find As Object
         Dim objDSet As New DataSet
         Dim objDAdapter As OleDbDataAdapter
 
         ' The trailing "%" makes LIKE a prefix match, so "EX1" finds "EX1", "EX10" and "EX1A". An
         ' empty box gives "%", which lists every active expense.
-        i_val = Txt_Find.Text & "%"
+        varTxt_Find = Txt_Find.Text & "%"
 
         ' The form switch happens before the lookup, so it applies on both the found and not-found
         ' paths.
@@ -48,7 +48,7 @@ Public Class frm_MobileInsert2_2
         SQLstr = "SELECT Expense.ExpID FROM Expense WHERE Expense.IsInActive = 0 AND Expense.ExpID LIKE ? "
 
         objCMD = New OleDbCommand(SQLstr, objCnX)
-        objCMD.Parameters.AddWithValue("?", i_val)
+        objCMD.Parameters.AddWithValue("?", varTxt_Find)
 
         Dim sExpID As String
 
@@ -67,7 +67,7 @@ Public Class frm_MobileInsert2_2
             objDAdapter = New OleDbDataAdapter(SQLstr, objCnX)
             ' OLE DB parameters are positional, so the value must be added again for the adapter's
             ' own command.
-            objDAdapter.SelectCommand.Parameters.AddWithValue("?", i_val)
+            objDAdapter.SelectCommand.Parameters.AddWithValue("?", varTxt_Find)
 
             objDAdapter.Fill(objDSet, "Expense")
 
