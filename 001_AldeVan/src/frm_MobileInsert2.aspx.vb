@@ -78,9 +78,9 @@ Public Class frm_MobileInsert2
         DBconn.Open()
 
         ' TOP 9 limits the list to nine codes, and only rows with IsInActive = 0 are listed.
-        Dim sqlEmp As Object = "SELECT TOP 9 Expense.ExpID FROM Expense WHERE IsInActive = 0"
-        Dim daEmp As New OleDbDataAdapter(CStr(sqlEmp), DBconn)
-        daEmp.Fill(ds, "Expense")
+        Dim sqlExpense As Object = "SELECT TOP 9 Expense.ExpID FROM Expense WHERE IsInActive = 0"
+        Dim daExpense As New OleDbDataAdapter(CStr(sqlExpense), DBconn)
+        daExpense.Fill(ds, "Expense")
         Exp_List.DataSource = ds.Tables("Expense").DefaultView
         Exp_List.DataTextField = "ExpID"
         Exp_List.DataValueField = "ExpID"

@@ -27,7 +27,7 @@ Partial Public Class frm_MobileInsert4
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim varUnit As Object
         Dim varLength As Integer
-        Dim MarArry() As String
+        Dim varChars() As String
         Dim varComma As Boolean = False
 
         varUnit = Request.Item("unit")
@@ -36,11 +36,11 @@ Partial Public Class frm_MobileInsert4
 
         ' A comma anywhere rejects the value. For example, "1,000" is rejected even where
         ' IsNumeric accepts it.
-        ReDim MarArry(varLength)
+        ReDim varChars(varLength)
         If varLength > 1 Then
             For I As Integer = 0 To varLength - 1
-                MarArry(I) = varUnit.Substring(I, 1)
-                If MarArry(I) = "," Then
+                varChars(I) = varUnit.Substring(I, 1)
+                If varChars(I) = "," Then
                     varComma = True
                     Exit For
                 End If

@@ -57,16 +57,16 @@ Public Class frm_MobileInsert6
       Dim Flag As Boolean = False
       ' Request returns Nothing when "Mu" is absent; Len then gives 0 and the comma scan is
       ' skipped.
-      Dim stringBuilder
-      stringBuilder = Request("Mu")
-      Dim myInteger As Integer = Len(stringBuilder)
+      Dim myMu
+      myMu = Request("Mu")
+      Dim myLength As Integer = Len(myMu)
 
-      Dim myArray(myInteger) As String
+      Dim myArray(myLength) As String
       ' Input of one character is not scanned; IsNumeric below decides it alone.
-      If myInteger > 1 Then
+      If myLength > 1 Then
          Dim i As Integer
-         For i = 0 To myInteger - 1
-            myArray(i) = stringBuilder.Substring(i, 1)
+         For i = 0 To myLength - 1
+            myArray(i) = myMu.Substring(i, 1)
 
             ' IsNumeric accepts digit-grouping commas such as "1,000", so this flag is what
             ' rejects them.
@@ -82,7 +82,7 @@ Public Class frm_MobileInsert6
       If Session("Mu") = "" Then
          ' Failed input hides the lists and the command so no flag can be toggled. Commas and
          ' negatives are rejected by the next branch, and zero is accepted.
-         If IsNumeric(stringBuilder) = False Then
+         If IsNumeric(myMu) = False Then
             lbl_msg.Text = "Error! Enter a Valid Number."
             Label2.Visible = False
             List1.Visible = False
@@ -90,7 +90,7 @@ Public Class frm_MobileInsert6
             List3.Visible = False
             Command1.Visible = False
 
-         ElseIf stringBuilder = "" Or Flag = True Or stringBuilder < 0 Then
+         ElseIf myMu = "" Or Flag = True Or myMu < 0 Then
             lbl_msg.Text = "Error! Enter a Valid Number."
             Label2.Visible = False
             List1.Visible = False
