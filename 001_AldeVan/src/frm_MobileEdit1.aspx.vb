@@ -48,9 +48,7 @@ Public Class frm_MobileEdit1
     End Sub
 
     Private Sub Form1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Activate
-        Dim TextChange As Object
-        TextChange = Session.Item("Prj_val")
-        If TextChange <> "" Then
+        If Session.Item("Prj_val") <> "" Then
 
             Proj_Txt.Text = Session.Item("Prj_val")
         Else

@@ -35,12 +35,7 @@ Public Class MobileInsertCard1_1
     ''' Each activation recopies TEDate into sDate; an unset TEDate leaves sDate as Nothing.
     ''' </summary>
     Private Sub Form1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Activate
-        Dim Passed_Date As Object
-
-
-
-        Passed_Date = Session("TEDate")
-        Session("sDate") = Passed_Date
+        Session("sDate") = Session("TEDate")
 
 
     End Sub
