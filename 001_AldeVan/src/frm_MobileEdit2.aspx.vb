@@ -78,13 +78,13 @@ Partial Public Class frm_MobileEdit2
     End Sub
 
     Private Sub Form1_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Form1.Activate
-        Dim Exact_val As Object
+        Dim ExpVal As Object
 
         ' Exp_val wins over ExpID. Trim turns a missing or blank Exp_val into "", which falls back
         ' to ExpID.
-        Exact_val = Trim(CStr(Session("Exp_val")))
-        If Exact_val <> "" Then
-            Exp_Txt.Text = CStr(Exact_val)
+        ExpVal = Trim(CStr(Session("Exp_val")))
+        If ExpVal <> "" Then
+            Exp_Txt.Text = CStr(ExpVal)
 
         Else
             Exp_Txt.Text = CStr(Session("ExpID"))
