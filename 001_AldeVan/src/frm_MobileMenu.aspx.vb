@@ -101,19 +101,19 @@ Partial Public Class frm_MobileMenu
                             Secsettings3 = reader1.Item("Settings")
                         End While
                         reader1.Close()
-                        Dim strarray3 As String
-                        Dim strarray2 As String
-                        Dim strarray4 As String
-                        Dim strarray5 As String
-                        strarray3 = Secsettings3.Substring(0, 1)
-                        strarray2 = Secsettings3.Substring(2, 1)
-                        strarray4 = Secsettings3.Substring(4, 1)
-                        strarray5 = Secsettings3.Substring(6, 1)
-                        Session("add") = strarray5
-                        Session("delete") = strarray4
-                        Session("Read") = strarray3
-                        Session("Update") = strarray2
-                        If strarray3 = "0" Then 'If user has no right to read then hide the entire module
+                        Dim strRead As String
+                        Dim strUpdate As String
+                        Dim strDelete As String
+                        Dim strAdd As String
+                        strRead = Secsettings3.Substring(0, 1)
+                        strUpdate = Secsettings3.Substring(2, 1)
+                        strDelete = Secsettings3.Substring(4, 1)
+                        strAdd = Secsettings3.Substring(6, 1)
+                        Session("add") = strAdd
+                        Session("delete") = strDelete
+                        Session("Read") = strRead
+                        Session("Update") = strUpdate
+                        If strRead = "0" Then 'If user has no right to read then hide the entire module
                             Link7.Visible = False
                             Link3.Visible = False
                             Link2.Visible = False
@@ -121,14 +121,14 @@ Partial Public Class frm_MobileMenu
                             Link5.Visible = False
                             Label4.Text = "Access Denied"
                         End If
-                        If strarray2 = "0" Then     ' if user has no right to update then hide only update option
+                        If strUpdate = "0" Then     ' if user has no right to update then hide only update option
                             Link3.Visible = False
 
                         End If
-                        If strarray4 = "0" Then      'If user has no rights to delete then hdie only delete option
+                        If strDelete = "0" Then      'If user has no rights to delete then hdie only delete option
                             Link4.Visible = False
                         End If
-                        If strarray5 = "0" Then    'If user has no right to insert then hide insert link
+                        If strAdd = "0" Then    'If user has no right to insert then hide insert link
                             Link7.Visible = False
                             Link3.Visible = False
                             Link5.Visible = False
