@@ -90,9 +90,9 @@ Public Class frm_MobileSearch
             Dim myDataset As New DataSet
             myConnection.Open()
 
-            Dim myCommand As New OleDb.OleDbDataAdapter(sQuery, myConnection)
-            myCommand.SelectCommand.Parameters.AddWithValue("@EmployeeID", CStr(Session("UserID")))
-            myCommand.Fill(myDataset, "ExpenseLog")
+            Dim myAdapter As New OleDb.OleDbDataAdapter(sQuery, myConnection)
+            myAdapter.SelectCommand.Parameters.AddWithValue("@EmployeeID", CStr(Session("UserID")))
+            myAdapter.Fill(myDataset, "ExpenseLog")
             myConnection.Close()
             myConnection = Nothing
             myDataset = Nothing
@@ -196,23 +196,23 @@ Public Class frm_MobileSearch
 
             myConnection.Open()
 
-            Dim myCommand As New OleDb.OleDbDataAdapter(sQuery, myConnection)
+            Dim myAdapter As New OleDb.OleDbDataAdapter(sQuery, myConnection)
 
             ' EmployeeID must be added first, then the values in split order, so each one lines up
             ' with its positional placeholder.
-            myCommand.SelectCommand.Parameters.AddWithValue("@EmployeeID", CStr(Session("UserID")))
+            myAdapter.SelectCommand.Parameters.AddWithValue("@EmployeeID", CStr(Session("UserID")))
             For fiCount = 0 To fsArray.Length - 1
                 If fsFieldName = "ELDate" Then
                     ' Dates are parsed with the invariant culture, which reads month before day.
                     ' For example, 02/03/2002 is February 3. A value that cannot be parsed throws,
                     ' and the Catch below shows the warning.
-                    myCommand.SelectCommand.Parameters.Add("@Value" & fiCount, OleDb.OleDbType.Date).Value = Date.Parse(fsArray(fiCount), Globalization.CultureInfo.InvariantCulture)
+                    myAdapter.SelectCommand.Parameters.Add("@Value" & fiCount, OleDb.OleDbType.Date).Value = Date.Parse(fsArray(fiCount), Globalization.CultureInfo.InvariantCulture)
                 Else
-                    myCommand.SelectCommand.Parameters.AddWithValue("@Value" & fiCount, fsArray(fiCount))
+                    myAdapter.SelectCommand.Parameters.AddWithValue("@Value" & fiCount, fsArray(fiCount))
                 End If
             Next
 
-            myCommand.Fill(myDataset, "ExpenseLog")
+            myAdapter.Fill(myDataset, "ExpenseLog")
 
             ' An empty result is still bound below, so the list shows nothing while this message
             ' explains why.
@@ -270,7 +270,7 @@ Public Class frm_MobileSearch
 
             myConnection.Close()
             myDataset = Nothing
-            myCommand = Nothing
+            myAdapter = Nothing
 
         Catch ex As Exception
             ' Every failure in the block ends here with this message, including connection errors
