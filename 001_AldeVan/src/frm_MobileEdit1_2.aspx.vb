@@ -34,7 +34,7 @@ Partial Public Class frm_MobileEdit1_2
         '----- declare objects used in the page
         Dim objConnect As New OleDbConnection(strConnectString)
         Dim objDataSet As New DataSet()
-        Dim varwhere As Object
+        Dim varSQL As Object
         Dim varTxt_Find As Object
 
         ' The trailing % turns LIKE into a prefix match, so "AB" finds "AB12". Empty text gives
@@ -45,8 +45,8 @@ Partial Public Class frm_MobileEdit1_2
         objConnect.Open()
         ' OLE DB placeholders are positional, so the parameter name "?" is ignored and only the
         ' order counts.
-        varwhere = "SELECT Project.ProjectID FROM Project WHERE Project.ProjectStatus = 'Active' AND Project.ProjectID LIKE ? "
-        Dim cmdExist As New OleDbCommand(varwhere, objConnect)
+        varSQL = "SELECT Project.ProjectID FROM Project WHERE Project.ProjectStatus = 'Active' AND Project.ProjectID LIKE ? "
+        Dim cmdExist As New OleDbCommand(varSQL, objConnect)
         cmdExist.Parameters.AddWithValue("?", varTxt_Find)
         ' ExecuteScalar reads only the first column of the first row, so it serves as an existence
         ' check. No match gives Nothing.
@@ -57,7 +57,7 @@ Partial Public Class frm_MobileEdit1_2
         Else
             Link1.Visible = False
             lbl_avail.Text = "Project ID:"
-            Dim objAdapter1 As New OleDbDataAdapter(CType(varwhere, String), objConnect)
+            Dim objAdapter1 As New OleDbDataAdapter(CType(varSQL, String), objConnect)
             ' The adapter has its own command, so the same prefix must be added again before the
             ' full list is fetched.
             objAdapter1.SelectCommand.Parameters.AddWithValue("?", varTxt_Find)
