@@ -191,7 +191,7 @@ Public Class frmWebiServer
     Private Sub fp_populateDBNames()
         Dim ldt_tables, ldt_cats As DataTable
         Dim ll_RowNum As Short
-        Dim ls_SQL, ls_DBName As String
+        Dim ls_msg, ls_DBName As String
         Dim lcn_connection As OleDb.OleDbConnection
 
         If txtServerName.Text.Trim() = "" Or (txtSaID.Text.Trim() = "" And Not chkUseWinAuth.Checked) Then Exit Sub
@@ -215,9 +215,9 @@ Public Class frmWebiServer
             Cursor.Current = Cursors.Default
             lblStatus.Text = ""
             lblStatus.Refresh()
-            ls_SQL = "An error occured while establishing connection with SQL BillQuick database." & vbCrLf & vbCrLf & "Error description: " & Err.Description
-            ls_SQL = ls_SQL & vbCrLf & vbCrLf & "Please provide the correct login credentials."
-            MessageBox.Show(ls_SQL, "Connectivity failed.", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            ls_msg = "An error occured while establishing connection with SQL BillQuick database." & vbCrLf & vbCrLf & "Error description: " & Err.Description
+            ls_msg = ls_msg & vbCrLf & vbCrLf & "Please provide the correct login credentials."
+            MessageBox.Show(ls_msg, "Connectivity failed.", MessageBoxButtons.OK, MessageBoxIcon.Information)
             lcn_connection.Close()
             lcn_connection = Nothing
             Exit Sub
@@ -267,7 +267,7 @@ Public Class frmWebiServer
 
     Private Function ff_ValidateConnectivity() As Boolean
         Dim lcn_connection As OleDb.OleDbConnection
-        Dim ls_SQL As String
+        Dim ls_msg As String
         lcn_connection = New OleDb.OleDbConnection
 
         On Error Resume Next
@@ -285,10 +285,10 @@ Connect:
         If Err.Number Then
             Err.Number = 0
             Cursor.Current = Cursors.Default
-            ls_SQL = "An error occured while establishing connection with SQL BillQuick database." & vbCrLf & vbCrLf & "Error Description : " & Err.Description
+            ls_msg = "An error occured while establishing connection with SQL BillQuick database." & vbCrLf & vbCrLf & "Error Description : " & Err.Description
             If fiFormIsLoaded = False Then
-                ls_SQL = ls_SQL & vbCrLf & vbCrLf & "Would you like to try with the different login credentials ?"
-                If MessageBox.Show(ls_SQL, "Connectivity failed.", MessageBoxButtons.YesNo, MessageBoxIcon.Stop) = DialogResult.Yes And fiFormIsLoaded = False Then
+                ls_msg = ls_msg & vbCrLf & vbCrLf & "Would you like to try with the different login credentials ?"
+                If MessageBox.Show(ls_msg, "Connectivity failed.", MessageBoxButtons.YesNo, MessageBoxIcon.Stop) = DialogResult.Yes And fiFormIsLoaded = False Then
                     GoTo Connect
                 Else
                     GoTo ConnectionFail
@@ -299,8 +299,8 @@ Connect:
         End If
         GoTo SUCCESS
 ConnectionFail:
-        ls_SQL = ls_SQL & vbCrLf & vbCrLf & "Please provide the correct login credentials."
-        MessageBox.Show(ls_SQL, "Connectivity failed.", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ls_msg = ls_msg & vbCrLf & vbCrLf & "Please provide the correct login credentials."
+        MessageBox.Show(ls_msg, "Connectivity failed.", MessageBoxButtons.OK, MessageBoxIcon.Information)
         lcn_connection.Close()
         lcn_connection = Nothing
         Return False
@@ -411,12 +411,12 @@ SUCCESS:
 
 
     Private Sub cmdVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdVerify.Click
-        Dim ls_ConnectString As String
+        Dim ls_DbPath As String
         Try
 
             If chkSQLServer.Checked Then
-                ls_ConnectString = MyTrim(cmbDatabaseNames.Text)
-                If ls_ConnectString = "" Then
+                ls_DbPath = MyTrim(cmbDatabaseNames.Text)
+                If ls_DbPath = "" Then
                     MessageBox.Show("Select the BillQuick database file.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
@@ -437,8 +437,8 @@ SUCCESS:
                         & vbCrLf & vbCrLf, "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
                 End If
-                ls_ConnectString = Trim(txtDb_Path.Text)
-                If ls_ConnectString = "" Then
+                ls_DbPath = Trim(txtDb_Path.Text)
+                If ls_DbPath = "" Then
                     MessageBox.Show("Select the BillQuick database file.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
