@@ -7,7 +7,7 @@ Public Class frmWebiServer
     Private fi_NeedsToUpdateWebSettings As Short = False
     Dim fiFormIsLoaded As Short = False
 
-    Private fs_connectstring, fs_ServerName, fs_InitialCatalog, fs_DBPwd, fs_TempDBDir As String
+    Private fs_connectstring, fs_ServerName, fs_InitialCatalog, fs_DBPwd, fs_DBPath As String
     
     Private fl_NumofEmp As Integer
     Private fs_SettingsPath As String
@@ -16,10 +16,10 @@ Public Class frmWebiServer
         Me.Close()
     End Sub
     Private Function ff_GetSettings(ByVal AppName As String, ByVal KeyName As String, ByVal filename As String) As String
-        Dim strString1 As String = New String(Chr(0), 255)
-        GetPrivateProfileString(AppName, KeyName, "", strString1, Len(strString1), filename)
-        strString1 = MyTrim(strString1)
-        Return strString1
+        Dim strValue As String = New String(Chr(0), 255)
+        GetPrivateProfileString(AppName, KeyName, "", strValue, Len(strValue), filename)
+        strValue = MyTrim(strValue)
+        Return strValue
     End Function
     Private Sub fp_FillDisplayVars()
         chkSQLServer.Checked = Val(ff_GetSettings("SETUP", "CHKSQLSERVER", fs_SettingsPath)) <> 0
@@ -330,9 +330,9 @@ SUCCESS:
                     gs_ConnectString = "Provider=SQLOLEDB;Data Source=" & fs_ServerName & ";Initial Catalog=" & fs_InitialCatalog & ";User ID=" & txtSaID.Text.Trim() & ";Password=" & txtSaPwd.Text.Trim() & ";"
                 End If
             Else
-                fs_TempDBDir = Trim(txtDb_Path.Text)
-                fs_DBPwd = ff_GetPwd(fs_TempDBDir)
-                gs_ConnectString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & fs_TempDBDir & ";Jet OLEDB:Database Password=" & fs_DBPwd
+                fs_DBPath = Trim(txtDb_Path.Text)
+                fs_DBPwd = ff_GetPwd(fs_DBPath)
+                gs_ConnectString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & fs_DBPath & ";Jet OLEDB:Database Password=" & fs_DBPwd
             End If
             fs_connectstring = gs_ConnectString
             gf_Connection(True)
@@ -352,27 +352,27 @@ SUCCESS:
     Public Function ff_GetPwd(ByRef filename As String, Optional ByVal SaveNewPasswd As String = "") As String
         Dim encString1 As String
         Dim String1 As String
-        Dim lf As String
+        Dim PwdFile As String
         Dim LoopCount As Short
         Dim x As Short
 
         filename = filename.Trim()
 
-        lf = Microsoft.VisualBasic.Left(filename, Len(filename) - 3) & "PWD"
+        PwdFile = Microsoft.VisualBasic.Left(filename, Len(filename) - 3) & "PWD"
 
         If SaveNewPasswd <> "" Then
 
         End If
         x = FreeFile()
         On Error Resume Next
-        FileOpen(x, lf, OpenMode.Input)
+        FileOpen(x, PwdFile, OpenMode.Input)
         If Err.Number = 53 Then
             encString1 = "57FA E3EE5 5"
             String1 = CStr(ff_crypt("D", "BRINOMEX", encString1))
             x = FreeFile()
             ' Now write the password to the file.
 
-            FileOpen(x, lf, OpenMode.Output)
+            FileOpen(x, PwdFile, OpenMode.Output)
             PrintLine(x, encString1)
             FileClose(x)
             Return String1
@@ -397,7 +397,7 @@ SUCCESS:
             FileClose(x)
             x = FreeFile()
             ' Now write the password to the file.
-            FileOpen(x, lf, OpenMode.Output)
+            FileOpen(x, PwdFile, OpenMode.Output)
             PrintLine(x, encString1)
             FileClose(x)
             ff_GetPwd = String1
@@ -943,7 +943,7 @@ SUCCESS:
             xmlAddream = xmlAddream & "<appSettings>" & vbCrLf
             ' data provider by user
             If Not chkSQLServer.Checked Then
-                xmlAddream = xmlAddream & "<add key='DBName' value = '" & fs_TempDBDir & "' />" & vbCrLf
+                xmlAddream = xmlAddream & "<add key='DBName' value = '" & fs_DBPath & "' />" & vbCrLf
                 xmlAddream = xmlAddream & "<add key='DataProvider' value = 'JET' />" & vbCrLf
             Else
                 xmlAddream = xmlAddream & "<add key='ServerName' value = '" & fs_ServerName & "' />" & vbCrLf
@@ -1052,10 +1052,10 @@ SUCCESS:
         fp_SetDisplayVars()
     End Sub
 
-    Private Function ff_WriteSettings(ByRef Form_Renamed As String, ByRef item As String, ByRef value As String, ByRef path As String) As Object
+    Private Function ff_WriteSettings(ByRef AppName As String, ByRef item As String, ByRef value As String, ByRef path As String) As Object
         Dim Retval As Object
 
-        Retval = WritePrivateProfileString(Form_Renamed, item, value, path)
+        Retval = WritePrivateProfileString(AppName, item, value, path)
         If Retval <> 1 Then
             MsgBox("An error has occurred.  Settings may not have been saved.", MsgBoxStyle.Exclamation, "WARNING")
         End If
