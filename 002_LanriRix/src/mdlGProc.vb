@@ -372,7 +372,7 @@ Module mdlGProc
 
         Dim s() As String
 
-        Dim SQLstr As String = ""
+        Dim ls_UpdateInfo As String = ""
         Dim JVersion, JRevision, Build, JBuild, jfinalversion, jnewfeatures, jsecurity, jprogbug, jrecomendation, jdownloadlocation, jspecialproc, jupgradeproc As String
 
 
@@ -382,15 +382,15 @@ Module mdlGProc
 
         Dim ForcedRead As Boolean = False
 
-        SQLstr = gf_GetWebDoc("http://updates.example/UserService/AldeVanUpdates.txt")
-        If SQLstr = "" Then
+        ls_UpdateInfo = gf_GetWebDoc("http://updates.example/UserService/AldeVanUpdates.txt")
+        If ls_UpdateInfo = "" Then
             Exit Sub
         End If
 
 
         Do While True
 
-            SQLstr = SQLstr.Replace(vbLf, "")
+            ls_UpdateInfo = ls_UpdateInfo.Replace(vbLf, "")
 
             JVersion = String.Empty
             JRevision = String.Empty
@@ -406,7 +406,7 @@ Module mdlGProc
             jspecialproc = String.Empty
 
 
-            s = SQLstr.Split(vbCr)
+            s = ls_UpdateInfo.Split(vbCr)
             If UBound(s) > 0 Then
                 JVersion = s(1)
                 JRevision = s(3)
@@ -429,10 +429,10 @@ Module mdlGProc
 
             If New Version(CInt(JVersion), CInt(JRevision), CInt(Build)) > New Version(CInt(vb_MajorVer), CInt(vb_MinorVer), CInt(vb_BuildVer)) Then
                 If jfinalversion <> "1" Then
-                    SQLstr = ""
+                    ls_UpdateInfo = ""
 
                     If MessageOnly = False Then
-                        SQLstr = gf_GetWebDoc(jdownloadlocation, , , 0, , , , True)
+                        ls_UpdateInfo = gf_GetWebDoc(jdownloadlocation, , , 0, , , , True)
                     Else
                         ls_updateV = JVersion & "." & JRevision & "." & Build
                         ls_CurV = vb_MajorVer & "." & vb_MinorVer & "." & vb_BuildVer
@@ -464,7 +464,7 @@ Module mdlGProc
                 Exit Sub
             Else
                 If ForcedRead = True Then
-                    SQLstr = gf_GetWebDoc("http://updates.example/UserService/AldeVanUpdates.txt")
+                    ls_UpdateInfo = gf_GetWebDoc("http://updates.example/UserService/AldeVanUpdates.txt")
                     ForcedRead = False
                 Else
                     Exit Do
@@ -492,8 +492,8 @@ Module mdlGProc
 
 
         Try
-            Dim strContent As Byte()
-            strContent = New [Byte](999) {}
+            Dim ReadBuffer As Byte()
+            ReadBuffer = New [Byte](999) {}
             Dim BytesRead As Integer
             Dim Cancelled As Boolean = False
 
@@ -531,8 +531,8 @@ Module mdlGProc
                 objMsg.pbProg.Maximum = webresp.ContentLength
                 gb_CancelPressed = False
                 Do
-                    BytesRead = s.Read(strContent, 0, 1000)
-                    ts.Write(strContent, 0, BytesRead)
+                    BytesRead = s.Read(ReadBuffer, 0, 1000)
+                    ts.Write(ReadBuffer, 0, BytesRead)
                     If objMsg.pbProg.Value + BytesRead <= objMsg.pbProg.Maximum Then
                         objMsg.pbProg.Value += BytesRead
                     Else
