@@ -99,13 +99,11 @@ Module mdlGProc
     End Function
     Public Function gf_GetfromRegLocalMachine(ByRef keybuffer As String, ByRef KeyValue As String, Optional ByVal defaultValue As String = "") As String
         Dim registryHandle As Microsoft.Win32.RegistryKey
-        Dim BufferString As String
         Dim returnValue As String
         Try
             returnValue = ""
 
-            BufferString = keybuffer
-            registryHandle = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(BufferString)
+            registryHandle = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(keybuffer)
             If registryHandle Is Nothing Then
                 If defaultValue <> "" Then
                     returnValue = defaultValue
@@ -123,12 +121,9 @@ Module mdlGProc
 
     Public Sub gp_WritetoReg(ByRef BufferString As String, ByRef TheKey As String, ByRef TheKeyValue As String)
         Dim rKey As Microsoft.Win32.RegistryKey
-        Dim BS As String = BufferString
-        Dim StrKey As String = TheKey
-        Dim RegData As Object = TheKeyValue
 
-        rKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(BS)
-        rKey.SetValue(StrKey, RegData)
+        rKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(BufferString)
+        rKey.SetValue(TheKey, TheKeyValue)
         rKey.Close()
     End Sub
 
