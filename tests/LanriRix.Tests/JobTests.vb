@@ -2,12 +2,12 @@ Imports System.Configuration
 Imports System.Net
 Imports LanriRix
 
-' One test per Manager job (M1-M10), each driving the real forms.
+' One test per thing the Manager does, each driving the real forms.
 <Collection("Manager")>
 Public Class JobTests
 
     <Fact>
-    Public Sub M1_StartShowsSplashThenWizardWithLastSettingsAndSwitchesSteps()
+    Public Sub StartShowsSplashThenWizardWithLastSettingsAndSwitchesSteps()
         ' A previous session saves its settings and position on close.
         Run(Sub()
                 Dim fm = OpenMain("[USERSETTING]" & vbCrLf & "FDOW=Wednesday" & vbCrLf & "MINTIMEINCR=0.5" & vbCrLf & "WEBFOLDER=/srv/web/")
@@ -45,7 +45,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M2_VerifyDatabaseFileReadsCompanyThenLicenceCheckRefusesAndExits()
+    Public Sub VerifyDatabaseFileReadsCompanyThenLicenceCheckRefusesAndExits()
         Dim db As String = NewDb()
         Dim coName As String = "", open As Boolean = True
         Dim seen = Run(Sub()
@@ -63,7 +63,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M3_SqlServerListsMarkedDatabasesChecksConnectivityThenRefuses()
+    Public Sub SqlServerListsMarkedDatabasesChecksConnectivityThenRefuses()
         Dim server As String = Path.GetDirectoryName(NewDb(name:="Acme.db"))
         NewDb(folder:=server, name:="Other.db")
         Sql(Path.Combine(server, "Other.db"), "DROP TABLE BQSTable;")
@@ -93,7 +93,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M4_ChangeThenValidateLicenceKeyIsRefusedAndNothingSaved()
+    Public Sub ChangeThenValidateLicenceKeyIsRefusedAndNothingSaved()
         Dim db As String = NewDb()
         Dim states As New List(Of String)
         Dim seen = Run(Sub()
@@ -113,7 +113,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M5_RegistrationKeyIsCheckedForLengthThenRefused()
+    Public Sub RegistrationKeyIsCheckedForLengthThenRefused()
         Dim db As String = NewDb("INSERT INTO BQLicense (ProductCode, LicKey, NumofUsers) VALUES ('BM08E', 'AAAA-0100-BBBB-CCCC', '5');")
         Dim seen = Run(Sub()
                            Dim fm = OpenMain()
@@ -127,7 +127,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M6_AssignMobileUsersEachWayCappedAndSaved()
+    Public Sub AssignMobileUsersEachWayCappedAndSaved()
         Dim db As String = NewDb()
         Dim lists As New List(Of String)
         Dim seen = Run(Sub()
@@ -168,7 +168,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub M7_UpdateWritesWebSettingsIntoWebConfig()
+    Public Sub UpdateWritesWebSettingsIntoWebConfig()
         Dim db As String = NewDb(), web As String = NewWebFolder()
         Dim seen = Run(Sub()
                            Dim fm = OpenMain("[USERSETTING]" & vbCrLf & "WEBFOLDER=" & web & "/")
@@ -193,7 +193,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M8_CloseAsksToSaveWebSettingsThenSavesSettingsAndPosition()
+    Public Sub CloseAsksToSaveWebSettingsThenSavesSettingsAndPosition()
         Dim db As String = NewDb(), web As String = NewWebFolder()
         Dim openAfterCancel As Boolean
         Dim seen = Run(Sub()
@@ -251,7 +251,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub M9_UpdateLinkShowsNoticeThenDownloadWithProgress()
+    Public Sub UpdateLinkShowsNoticeThenDownloadWithProgress()
         Dim site As String = Path.Combine(Path.GetTempPath(), "lrupd-" & Guid.NewGuid().ToString("N")), v = CurrentVersion()
         WriteManifest(site, v(0), v(1), v(2) + 1, "0", 200000)
         File.Delete(Path.Combine(AppDir(), "WMUpdate.exe"))
@@ -289,7 +289,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub M10_AboutShowsVersionHelpRunsExitCloses()
+    Public Sub AboutShowsVersionHelpRunsExitCloses()
         Dim version As String = "", drawn As Boolean, closeShown As Boolean, aboutGone As Boolean, mainGone As Boolean
         Dim seen = Run(Sub()
                            Dim fm = OpenMain()
