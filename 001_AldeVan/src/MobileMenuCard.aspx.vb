@@ -79,7 +79,7 @@ Public Class MobileMenuCard
             ArraySettings = Split(Settings, "|", , CompareMethod.Binary)
 
             If (ArraySettings.Length() < 9) Then
-                strAccess = CType(0, String)
+                strAccess = "0"
             Else
                 strAccess = ArraySettings(8)
             End If

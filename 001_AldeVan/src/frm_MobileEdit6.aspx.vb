@@ -42,26 +42,26 @@ Public Class frm_MobileEdit6
         ' mirrors the current flag so the click handler can flip it.
         If Session("ELBillable") = -1 Then
             List1.Items(0).Text = "Reset EL = Billable"
-            List1.Items(0).Value = CStr(-1)
+            List1.Items(0).Value = "-1"
         Else
             List1.Items(0).Text = "Set EL = Billable"
-            List1.Items(0).Value = CStr(0)
+            List1.Items(0).Value = "0"
         End If
 
         If Session("ELPosted") = -1 Then
             List2.Items(0).Text = "Reset EL = Posted"
-            List2.Items(0).Value = CStr(-1)
+            List2.Items(0).Value = "-1"
         Else
             List2.Items(0).Text = "Set EL = Posted"
-            List2.Items(0).Value = CStr(0)
+            List2.Items(0).Value = "0"
         End If
 
         If Session("ELPaid") = -1 Then
             List3.Items(0).Text = "Reset EL = Paid"
-            List3.Items(0).Value = CStr(-1)
+            List3.Items(0).Value = "-1"
         Else
             List3.Items(0).Text = "Set EL = Paid"
-            List3.Items(0).Value = CStr(0)
+            List3.Items(0).Value = "0"
         End If
 
     End Sub
@@ -81,7 +81,7 @@ Public Class frm_MobileEdit6
             ' Value is a string compared as a number, so "0" becomes "-1". Any other value is kept
             ' and still stored below.
             If List1.Items(SelIndex).Value = 0 Then
-                List1.Items(SelIndex).Value = CStr(-1)
+                List1.Items(SelIndex).Value = "-1"
             End If
             ' Session gets the string "-1" or "0". The numeric check in Form1_Activate accepts
             ' either.
@@ -89,7 +89,7 @@ Public Class frm_MobileEdit6
         Else
             List1.Items(SelIndex).Text = "Set EL = " & text(3)
             If List1.Items(SelIndex).Value = -1 Then
-                List1.Items(SelIndex).Value = CStr(0)
+                List1.Items(SelIndex).Value = "0"
             End If
             Session("ELBillable") = List1.Items(SelIndex).Value
         End If
@@ -107,13 +107,13 @@ Public Class frm_MobileEdit6
         If text(0) = "Set" Then
             List2.Items(SelIndex).Text = "Reset EL = " & text(3)
             If List2.Items(SelIndex).Value = 0 Then
-                List2.Items(SelIndex).Value = CStr(-1)
+                List2.Items(SelIndex).Value = "-1"
             End If
             Session("ELPosted") = List2.Items(SelIndex).Value
         Else
             List2.Items(SelIndex).Text = "Set EL = " & text(3)
             If List2.Items(SelIndex).Value = -1 Then
-                List2.Items(SelIndex).Value = CStr(0)
+                List2.Items(SelIndex).Value = "0"
             End If
             Session("ELPosted") = List2.Items(SelIndex).Value
         End If
@@ -131,14 +131,14 @@ Public Class frm_MobileEdit6
         If text(0) = "Set" Then
             List3.Items(SelIndex).Text = "Reset EL = " & text(3)
             If List3.Items(SelIndex).Value = 0 Then
-                List3.Items(SelIndex).Value = CStr(-1)
+                List3.Items(SelIndex).Value = "-1"
             End If
             Session("Reimbursable") = List3.Items(SelIndex).Value
             Session("ELPaid") = List3.Items(SelIndex).Value
         Else
             List3.Items(SelIndex).Text = "Set EL = " & text(3)
             If List3.Items(SelIndex).Value = -1 Then
-                List3.Items(SelIndex).Value = CStr(0)
+                List3.Items(SelIndex).Value = "0"
             End If
             Session("Reimbursable") = List3.Items(SelIndex).Value
             Session("ELPaid") = List3.Items(SelIndex).Value
